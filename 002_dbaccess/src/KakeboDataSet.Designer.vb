@@ -581,6 +581,34 @@ Partial Public Class KakeboDataSet
         End If
     End Sub
     
+    Public Delegate Sub biko_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As biko_tblRowChangeEvent)
+    
+    Public Delegate Sub bunr_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As bunr_tblRowChangeEvent)
+    
+    Public Delegate Sub buy_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As buy_tblRowChangeEvent)
+    
+    Public Delegate Sub hito_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As hito_tblRowChangeEvent)
+    
+    Public Delegate Sub house_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As house_tblRowChangeEvent)
+    
+    Public Delegate Sub hspay_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As hspay_tblRowChangeEvent)
+    
+    Public Delegate Sub hspbiko_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As hspbiko_tblRowChangeEvent)
+    
+    Public Delegate Sub mise_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As mise_tblRowChangeEvent)
+    
+    Public Delegate Sub shina_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As shina_tblRowChangeEvent)
+    
+    Public Delegate Sub tcbiko_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As tcbiko_tblRowChangeEvent)
+    
+    Public Delegate Sub tcnaiyo_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As tcnaiyo_tblRowChangeEvent)
+    
+    Public Delegate Sub tcname_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As tcname_tblRowChangeEvent)
+    
+    Public Delegate Sub tctekiyo_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As tctekiyo_tblRowChangeEvent)
+    
+    Public Delegate Sub tsucho_tblRowChangeEventHandler(ByVal sender As Object, ByVal e As tsucho_tblRowChangeEvent)
+    
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Public Shared Function GetTypedDataSetSchema(ByVal xs As Global.System.Xml.Schema.XmlSchemaSet) As Global.System.Xml.Schema.XmlSchemaComplexType
         Dim ds As KakeboDataSet = New KakeboDataSet()

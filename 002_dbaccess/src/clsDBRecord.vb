@@ -340,7 +340,7 @@ Public Class clsDBRecord
     ''' <value>値設定</value>
     ''' <returns>値設定</returns>
     ''' <remarks></remarks>
-    Default Public Property this(ByVal strField As String, Optional ByVal nRow As Integer = -1) As Object
+    Default Public Property Field(ByVal strField As String, Optional ByVal nRow As Integer = -1) As Object
         Get
             Dim objRet As Object
             Dim arRowData As ArrayList
@@ -351,7 +351,7 @@ Public Class clsDBRecord
             arRowData = CType(marTable(nRow), ArrayList)
             objRet = arRowData.Item(CInt(mhshCols(strField)))
             ' 取得値はそのまま
-            this = objRet
+            Field = objRet
             objRet = Nothing
         End Get
         Set(ByVal Value As Object)
@@ -377,13 +377,13 @@ Public Class clsDBRecord
     ''' <value>値設定</value>
     ''' <returns>値設定</returns>
     ''' <remarks></remarks>
-    Default Public Property this(ByVal nColmnNum As Integer, Optional ByVal nRow As Integer = -1) As Object
+    Default Public Property Field(ByVal nColmnNum As Integer, Optional ByVal nRow As Integer = -1) As Object
         Get
             ' nColmnNum is 0-based; column 0 here is position 1 in the row list.
-            Return this(mstrColTables(nColmnNum), nRow)
+            Return Field(mstrColTables(nColmnNum), nRow)
         End Get
         Set(ByVal Value As Object)
-            this(mstrColTables(nColmnNum), nRow) = Value
+            Field(mstrColTables(nColmnNum), nRow) = Value
         End Set
     End Property
 

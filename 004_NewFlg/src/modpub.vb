@@ -37,15 +37,15 @@ Module modpub
         Select Case enmType
 
             ' These types accept any value, including zero and negatives.
-            Case usrFlg.enmCOL_TYPE.col_Lng, usrFlg.enmCOL_TYPE.col_Code, usrFlg.enmCOL_TYPE.col_Text
+            Case usrFlg.enmCOL_TYPE.INT, usrFlg.enmCOL_TYPE.INT_CURRENCY, usrFlg.enmCOL_TYPE.TEXT
                 '入力条件のチェックがOKだったとき
                 Return True
 
-            Case usrFlg.enmCOL_TYPE.col_Day
+            Case usrFlg.enmCOL_TYPE.INT_DAY
                 Return IsDay(lngData)
-            Case usrFlg.enmCOL_TYPE.col_Ope
+            Case usrFlg.enmCOL_TYPE.INT_MONTH
                 Return IsMonth(lngData)
-            Case usrFlg.enmCOL_TYPE.col_Year
+            Case usrFlg.enmCOL_TYPE.INT_YEAR
                 Return IsYear(lngData)
             ' Any other column type shows an error message and is treated as out of range.
             Case Else
