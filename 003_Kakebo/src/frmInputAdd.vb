@@ -114,7 +114,7 @@ Friend Class frmInputAdd
 		'スプレッド上の主キー項目を順に設定
 		For i = 0 To usrFlg.MaxRow - 1
 			'データを取得
-			Dim vntKey As Object = usrFlg.get_FieldObj(i, mCols(lngTgtKeyNum).ipointx)
+			Dim vntKey As Object = usrFlg.FieldObj(i, mCols(lngTgtKeyNum).ipointx)
 			
 			'追加処理
 			Call DBAccess_Put2_SaveMain_Add(i, objRecSet)
@@ -183,7 +183,7 @@ Friend Class frmInputAdd
 			'現在行は、フラグのMAXROW-1となる
 			For i = 0 To .MaxRow - 1
 				'データを取得
-				vntKeyNo = .get_FieldObj(i, nColNo)
+				vntKeyNo = .FieldObj(i, nColNo)
 				
 				'空のデータの場合のみ採番行数を加算する
 				If IsObjectNull(vntKeyNo) Then

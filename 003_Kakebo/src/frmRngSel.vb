@@ -390,7 +390,7 @@ Friend Class frmRngSel
                 intLoopCnt = 0
 
                 While Not .EOF
-                    objData = .Item(0)
+                    objData = .Field(0)
 
                     If VarType(objData) = VariantType.Null Then
                         objData = ""
@@ -885,8 +885,8 @@ EventExitSub:
             End If
 
             If Not .EOF And Not .BOF Then
-                vntData = .Item("RESULT")
-                strRetData = GetVntToEDataType(vntData, mCols(intColNum).eDataType)
+                vntData = .Field("RESULT")
+                strRetData = GetVntToEDataType(vntData, mCols(intColNum).eDataType, enmNULLSETTYPE.ZEROSTR)
             Else
                 strRetData = ""
             End If

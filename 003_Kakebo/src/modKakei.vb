@@ -1253,9 +1253,9 @@ return_normaly:
     ''' </summary>
     Private Sub WaitS(ByRef sec As Single)
         Dim sngEnd As Single
-        sngEnd = Timer + sec '終了時間を計算
+        sngEnd = DateAndTime.Timer + sec '終了時間を計算
 
-        Do While sngEnd >= Timer
+        Do While sngEnd >= DateAndTime.Timer
             '秒数を経過するまでループ
             System.Windows.Forms.Application.DoEvents()
         Loop
@@ -2132,21 +2132,21 @@ return_normaly:
 
         Select Case enmDataType
             Case enmDataType.eSmallint
-                eColType = NewFlg.usrFlg.enmCOL_TYPE.COL_TYPE_INT_SMALL
+                eColType = NewFlg.usrFlg.enmCOL_TYPE.SMALLINT
             Case enmDataType.eInteger
-                eColType = NewFlg.usrFlg.enmCOL_TYPE.COL_TYPE_INT
+                eColType = NewFlg.usrFlg.enmCOL_TYPE.INT
             Case enmDataType.eInt_DAY
-                eColType = NewFlg.usrFlg.enmCOL_TYPE.COL_TYPE_INT_DAY
+                eColType = NewFlg.usrFlg.enmCOL_TYPE.INT_DAY
             Case enmDataType.eInt_MON
-                eColType = NewFlg.usrFlg.enmCOL_TYPE.COL_TYPE_INT_MON
+                eColType = NewFlg.usrFlg.enmCOL_TYPE.INT_MONTH
             Case enmDataType.eInt_YEAR
-                eColType = NewFlg.usrFlg.enmCOL_TYPE.COL_TYPE_INT_YEAR
+                eColType = NewFlg.usrFlg.enmCOL_TYPE.INT_YEAR
             Case enmDataType.eInt_CURRENCY
-                eColType = NewFlg.usrFlg.enmCOL_TYPE.COL_TYPE_INT_CURRENCY
+                eColType = NewFlg.usrFlg.enmCOL_TYPE.INT_CURRENCY
             Case enmDataType.eText
-                eColType = NewFlg.usrFlg.enmCOL_TYPE.COL_TYPE_STR
+                eColType = NewFlg.usrFlg.enmCOL_TYPE.TEXT
             Case enmDataType.eText_IMENG
-                eColType = NewFlg.usrFlg.enmCOL_TYPE.COL_TYPE_STR_IME
+                eColType = NewFlg.usrFlg.enmCOL_TYPE.TEXT_IMENG
         End Select
         ' For a data type not listed above, eColType keeps its zero value.
         ufgCtl.ColFormat(nCol) = eColType

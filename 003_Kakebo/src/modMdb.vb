@@ -33,12 +33,12 @@ Module modMdb
             intResult = 1
             ' ReleaseComObject returns the remaining reference count, so the loop runs until it
             ' reaches zero and the runtime wrapper for the catalog is fully released.
-            Do While intResult > 0
+            Do While intResult > 0 AndAlso System.Runtime.InteropServices.Marshal.IsComObject(objCat)
                 intResult = System.Runtime.InteropServices.Marshal.ReleaseComObject(objCat)
             Loop
             intResult = 1
             ' obj holds what Catalog.Create returns and gets the same full release as the catalog.
-            Do While intResult > 0
+            Do While intResult > 0 AndAlso System.Runtime.InteropServices.Marshal.IsComObject(obj)
                 intResult = System.Runtime.InteropServices.Marshal.ReleaseComObject(obj)
             Loop
 
@@ -351,7 +351,7 @@ MdbRebuildFailure:
                 For nColNo = 1 To objTbl.typCols.Length - 1
                     With objTbl
                         obj = objWkRs(.typCols(nColNo).sFieldName)
-                        objRs.Item(.typCols(nColNo).sFieldName) = obj
+                        objRs.Field(.typCols(nColNo).sFieldName) = obj
                     End With
                 Next
                 objRs.RowUpDate()

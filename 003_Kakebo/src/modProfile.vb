@@ -49,11 +49,11 @@ Module modProfile
         ''' fill it to at least lngBufSize characters first. The return value is the count of
         ''' characters copied.
         ''' </summary>
-        Declare Function GetPrivateProfileString_orig Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal AppName As String, ByVal KeyName As String, ByVal keydefault As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)> ByRef sReadBuf As String, ByVal lngBufSize As Integer, ByVal FileName As String) As Integer
+        Declare Function GetPrivateProfileString_orig Lib "kernel32" Alias "GetPrivateProfileStringA" (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal AppName As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal KeyName As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal keydefault As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)> ByRef sReadBuf As String, ByVal lngBufSize As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal FileName As String) As Integer
         ''' <summary>
         ''' Returns nonzero on success and zero on failure.
         ''' </summary>
-        Declare Function WritePrivateProfileString_orig Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal AppName As String, ByVal KeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
+        Declare Function WritePrivateProfileString_orig Lib "kernel32" Alias "WritePrivateProfileStringA" (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal AppName As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal KeyName As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpString As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
 
         Public Shared Function GetPrivateProfileString(ByVal AppName As String, ByVal KeyName As String, ByVal keydefault As String, ByRef sReadBuf As String, ByVal lngBufSize As Integer, ByVal FileName As String) As Integer
             Dim intFile As Integer = modProfile.Win32Wrap.GetPrivateProfileString_orig(AppName, (KeyName), (keydefault), sReadBuf, lngBufSize, FileName)
