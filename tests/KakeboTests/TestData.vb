@@ -1,0 +1,19 @@
+Imports Kakebo
+
+''' <summary>
+''' A fresh data folder for each test: the program's paths (db\Kakebo.ini, db\Kakebo.mdb) point into
+''' a new temporary folder, as InitApp_1st sets them beside Kakebo.exe.
+''' </summary>
+Friend Module TestData
+    Friend Function NewPublic() As clsPublic
+        modProfile.sNull = Chr(0)
+        Dim strDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "kakebo-test-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(IO.Path.Combine(strDir, "db"))
+        Dim objPub As New clsPublic
+        objPub.sAppPath = strDir
+        objPub.sInitFilePath = strDir & "\db\Kakebo.ini"
+        objPub.sDBPath = strDir & "\db\Kakebo.mdb"
+        modKakei.ObjPublic = objPub
+        Return objPub
+    End Function
+End Module
