@@ -8,7 +8,8 @@ export LANG=ja_JP.SJIS MONO_IOMAP=all
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:97
   Xvfb "$DISPLAY" -screen 0 1280x1024x24 >/dev/null 2>&1 &
-  trap 'kill $! 2>/dev/null || true' EXIT
+  xvfb=$!
+  trap 'kill $xvfb 2>/dev/null || true' EXIT
   sleep 1
 fi
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
