@@ -4,8 +4,8 @@
 #   libaccessodbc.so (Access ODBC driver)   into the system's ODBC driver
 #                    folder, registered in odbcinst.ini as
 #                    "Microsoft Access Driver (*.mdb)"
-# Needs (Debian): gcc unixodbc unixodbc-dev libsqliteodbc; run as root for
-# the driver install.
+# Needs (Debian): gcc unixodbc unixodbc-dev libsqliteodbc odbcinst; run as
+# root for the driver install.
 # Usage: stubs/build-native.sh OUTDIR
 set -e
 
@@ -25,6 +25,10 @@ DRIVER_NAME="Microsoft Access Driver (*.mdb)"
 
 if [ ! -e "$SQLITE_DRIVER" ]; then
     echo "$SQLITE_DRIVER not found: install libsqliteodbc" >&2
+    exit 1
+fi
+if [ ! -e /usr/include/sql.h ]; then
+    echo "/usr/include/sql.h not found: install unixodbc-dev" >&2
     exit 1
 fi
 

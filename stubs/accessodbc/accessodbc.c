@@ -7,23 +7,26 @@
  * Each .mdb file is a SQLite database.  This is a small unixODBC driver
  * over Debian's SQLite ODBC driver (libsqlite3odbc.so): it is linked
  * against it, so the driver manager finds every ODBC call not defined here
- * in that library.  Defined here:
+ * in that library.  What is done here:
  *  - SQLDriverConnect(W): DBQ=<file> (backslashes allowed) becomes the
- *    SQLite driver's Database=<file>.
+ *    SQLite driver's Database=<file>.  A zero-byte file is an empty
+ *    database.
  *  - SQLExecDirect(W), SQLPrepare(W): the Jet SQL that SQLite lacks is
  *    carried out as Jet would:
  *      ALTER TABLE t ALTER [COLUMN] <definition>, and
  *      ALTER TABLE t ADD [COLUMN] <definition> with Not Null, UNIQUE or
  *      PRIMARY KEY, by rebuilding the table (new table with the new
- *      definition, rows copied, old one dropped, new one renamed);
- *      the Jet type word LONG (Long Integer) becomes INTEGER in column
- *      definitions, so numbers come back as numbers.
+ *      definition, rows copied, old one dropped, new one renamed, its
+ *      indexes made again), all or nothing;
+ *      the Jet type word LONG (Long Integer) is stored as INTEGER in
+ *      column definitions, so numbers come back as numbers.
  *    Everything else goes to SQLite unchanged.
- *  - The W calls take UTF-16 from the program and give the SQLite driver
- *    UTF-8, which is what it stores; the driver manager would otherwise
- *    convert through the locale's code page (Shift-JIS here).
- *    SQLGetDiagRecW and SQLColAttributeW do the same for messages and
- *    column names coming back.
+ *  - Text: the SQLite driver stores UTF-8 and has no W calls.  The program
+ *    uses only W calls (UTF-16), and unixODBC would convert them through
+ *    the locale's code page (Shift-JIS here), byte by byte for the
+ *    connection string.  So the W calls the program makes are defined
+ *    here, converting between UTF-16 and UTF-8 (see "the other W calls");
+ *    data values are converted by the SQLite driver itself (SQL_C_WCHAR).
  *  - SQLAllocHandle/SQLAllocStmt/SQLFreeHandle/SQLFreeStmt, only to know
  *    the connection of a statement (the rebuild needs a second statement).
  */
@@ -56,12 +59,18 @@ static void *real(const char *name)
     if (real_##name == NULL) \
         *(void **)&real_##name = real(#name)
 
-static SQLRETURN exec_sql(SQLHSTMT stmt, const char *sql)
+static void close_cursor(SQLHSTMT stmt)
 {
-    REAL(SQLExecDirect, (SQLHSTMT, SQLCHAR *, SQLINTEGER));
     REAL(SQLFreeStmt, (SQLHSTMT, SQLUSMALLINT));
 
     real_SQLFreeStmt(stmt, SQL_CLOSE);
+}
+
+static SQLRETURN exec_sql(SQLHSTMT stmt, const char *sql)
+{
+    REAL(SQLExecDirect, (SQLHSTMT, SQLCHAR *, SQLINTEGER));
+
+    close_cursor(stmt);
     return real_SQLExecDirect(stmt, (SQLCHAR *)sql, SQL_NTS);
 }
 
@@ -153,7 +162,7 @@ static char *from_w(const SQLWCHAR *w, SQLINTEGER len)
 static SQLINTEGER to_w(const char *s, SQLWCHAR *w, SQLINTEGER max)
 {
     const unsigned char *p = (const unsigned char *)s;
-    SQLINTEGER n = 0;
+    SQLINTEGER n = 0, cut = -1;
 
     while (*p) {
         unsigned long c = *p++;
@@ -163,20 +172,22 @@ static SQLINTEGER to_w(const char *s, SQLWCHAR *w, SQLINTEGER max)
             c &= 0x3F >> more;
         for (; more && (*p & 0xC0) == 0x80; more--)
             c = (c << 6) | (*p++ & 0x3F);
+        if (cut < 0 && n + (c >= 0x10000 ? 2 : 1) >= max)
+            cut = n;                    /* no room for it and the NUL */
         if (c >= 0x10000) {
-            if (n + 2 < max) {
+            if (cut < 0) {
                 w[n] = 0xD800 + ((c - 0x10000) >> 10);
                 w[n + 1] = 0xDC00 + ((c - 0x10000) & 0x3FF);
             }
             n += 2;
         } else {
-            if (n + 1 < max)
+            if (cut < 0)
                 w[n] = c;
             n++;
         }
     }
     if (max > 0)
-        w[n < max ? n : max - 1] = 0;
+        w[cut < 0 ? n : cut] = 0;
     return n;
 }
 
@@ -233,6 +244,37 @@ static SQLHDBC dbc_of(SQLHSTMT stmt)
     return dbc;
 }
 
+/* The last message read on each handle (see SQLGetDiagRecW). */
+struct diag {
+    SQLHANDLE h;
+    char state[6];
+    SQLINTEGER native;
+    char msg[1024];
+};
+
+static struct diag diags[16];
+static int next_diag;
+
+static struct diag *find_diag(SQLHANDLE h)
+{
+    int i;
+
+    for (i = 0; i < 16; i++)
+        if (diags[i].h == h)
+            return &diags[i];
+    return NULL;
+}
+
+static void forget_diag(SQLHANDLE h)
+{
+    struct diag *d;
+
+    pthread_mutex_lock(&links_lock);
+    if ((d = find_diag(h)) != NULL)
+        d->h = NULL;
+    pthread_mutex_unlock(&links_lock);
+}
+
 SQLRETURN SQL_API SQLAllocHandle(SQLSMALLINT type, SQLHANDLE in, SQLHANDLE *out)
 {
     SQLRETURN rc;
@@ -261,6 +303,7 @@ SQLRETURN SQL_API SQLFreeHandle(SQLSMALLINT type, SQLHANDLE h)
 
     if (type == SQL_HANDLE_STMT)
         forget(h);
+    forget_diag(h);
     return real_SQLFreeHandle(type, h);
 }
 
@@ -268,8 +311,10 @@ SQLRETURN SQL_API SQLFreeStmt(SQLHSTMT stmt, SQLUSMALLINT option)
 {
     REAL(SQLFreeStmt, (SQLHSTMT, SQLUSMALLINT));
 
-    if (option == SQL_DROP)
+    if (option == SQL_DROP) {
         forget(stmt);
+        forget_diag(stmt);
+    }
     return real_SQLFreeStmt(stmt, option);
 }
 
@@ -455,15 +500,15 @@ static void put_def(struct str *b, const char *s, const char *end)
     }
 }
 
-/* Does the definition have NOT NULL / UNIQUE / PRIMARY (KEY)? */
-static int has_word(const char *s, const char *end, const char *word)
+/* Does s..end have the word (followed by the word next, unless NULL)? */
+static int has_words(const char *s, const char *end, const char *word, const char *next)
 {
     struct tok t, u;
-    const char *p = s;
+    const char *p = next_tok(s, end, &t);
 
-    for (p = next_tok(p, end, &t); t.n > 0; t = u) {
+    for (; t.n > 0; t = u) {
         p = next_tok(p, end, &u);
-        if (strcmp(word, "not null") == 0 ? (is(&t, "not") && is(&u, "null")) : is(&t, word))
+        if (is(&t, word) && (next == NULL || is(&u, next)))
             return 1;
     }
     return 0;
@@ -569,7 +614,7 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
     struct items it;
     char *name = NULL, *sql = NULL, *col;
     char *extra[64];
-    int i, nextra = 0, found = -1;
+    int i, nextra = 0, found = -1, last = -1;
     SQLHDBC dbc = dbc_of(stmt);
     SQLHSTMT h = NULL;
     SQLRETURN rc = SQL_ERROR;
@@ -611,7 +656,7 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
     if (SQL_SUCCEEDED(exec_sql(h, q.s)))
         while (nextra < 64 && SQL_SUCCEEDED(real_SQLFetch(h)))
             extra[nextra++] = get_text(h, 1);
-    exec_sql(h, "SELECT 1");                    /* closes the read */
+    close_cursor(h);
 
     /* its column list */
     {
@@ -630,6 +675,7 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
         next_tok(it.start[i], it.end[i], &c);
         if (c.n == 0 || is_constraint(&c))
             continue;
+        last = i;
         cname = unquote(&c);
         if (same(cname, strlen(cname), col))
             found = i;
@@ -658,7 +704,6 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
     puts_(&create, "CREATE TABLE " TMP_TABLE " (");
     for (i = 0; i < it.n; i++) {
         struct tok c;
-        int last_col = 1, j;
 
         next_tok(it.start[i], it.end[i], &c);
         if (i > 0)
@@ -666,7 +711,8 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
         if (i == found) {
             put(&create, " ", 1);
             puts_(&create, def);
-            if (has_word(it.start[i], it.end[i], "primary") && !has_word(def, def_end, "primary"))
+            if (has_words(it.start[i], it.end[i], "primary", NULL)
+                && !has_words(def, def_end, "primary", NULL))
                 puts_(&create, " PRIMARY KEY");
             put(&create, " ", 1);
         } else {
@@ -679,7 +725,7 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
             puts_(&vals, ", ");
         }
         put(&cols, c.p, c.n);
-        if (i == found && has_word(def, def_end, "not null")) {
+        if (i == found && has_words(def, def_end, "not", "null")) {
             puts_(&vals, "COALESCE(");
             put(&vals, c.p, c.n);
             puts_(&vals, ", ");
@@ -688,17 +734,10 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
         } else {
             put(&vals, c.p, c.n);
         }
-        for (j = i + 1; j < it.n; j++) {
-            struct tok d;
-
-            next_tok(it.start[j], it.end[j], &d);
-            if (d.n > 0 && !is_constraint(&d))
-                last_col = 0;
-        }
-        if (add && last_col) {                  /* the new column after the last one */
+        if (add && i == last) {                 /* the new column after the last one */
             puts_(&create, ", ");
             puts_(&create, def);
-            if (has_word(def, def_end, "not null")) {
+            if (has_words(def, def_end, "not", "null")) {
                 puts_(&cols, ", ");
                 put(&cols, newname.p, newname.n);
                 puts_(&vals, ", ");
@@ -815,8 +854,8 @@ static int jet_sql(const char *sql, struct str *out, struct tok *table, int *add
         end--;
     while (p < end && (*p == ' ' || *p == '\t' || *p == '\r' || *p == '\n'))
         p++;
-    if (*add && !has_word(p, end, "not null") && !has_word(p, end, "unique")
-        && !has_word(p, end, "primary")) {
+    if (*add && !has_words(p, end, "not", "null") && !has_words(p, end, "unique", NULL)
+        && !has_words(p, end, "primary", NULL)) {
         struct str def = { 0 };
 
         put_def(&def, p, end);
@@ -837,6 +876,7 @@ static SQLRETURN exec_jet(SQLHSTMT stmt, const char *sql)
     int add = 0;
     SQLRETURN rc;
 
+    forget_diag(stmt);
     switch (jet_sql(sql, &out, &table, &add)) {
     case REWRITTEN:
         rc = exec_sql(stmt, out.s);
@@ -859,6 +899,7 @@ static SQLRETURN prepare_jet(SQLHSTMT stmt, const char *sql)
     SQLRETURN rc;
     REAL(SQLPrepare, (SQLHSTMT, SQLCHAR *, SQLINTEGER));
 
+    forget_diag(stmt);
     if (jet_sql(sql, &out, &table, &add) == REWRITTEN)
         sql = out.s;
     rc = real_SQLPrepare(stmt, (SQLCHAR *)sql, SQL_NTS);
@@ -917,8 +958,9 @@ SQLRETURN SQL_API SQLPrepareW(SQLHSTMT stmt, SQLWCHAR *text, SQLINTEGER len)
  * Unicode driver: it then makes no conversions and wants a W form of every
  * call that has one.  (Without SQLDriverConnectW it converts the
  * connection string byte by byte, which loses any Japanese in the path.)
- * So each W call the program makes is here: text goes to SQLite as UTF-8
- * and comes back as UTF-16; everything else goes straight through.
+ * So each W call System.Data.Odbc makes for the program is here: text goes
+ * to SQLite as UTF-8 and comes back as UTF-16; the rest goes straight
+ * through.
  */
 
 /* UTF-8 text into out as UTF-16.  max and *len count bytes (bytes = 1)
@@ -1016,21 +1058,44 @@ SQLRETURN SQL_API SQLColAttributeW(SQLHSTMT stmt, SQLUSMALLINT col, SQLUSMALLINT
     return rc;
 }
 
+/*
+ * The SQLite driver gives a message only once, but the driver manager reads
+ * it once for itself and then again for the program; so the last message
+ * read on each handle is kept, and given again while the driver has none.
+ */
 SQLRETURN SQL_API SQLGetDiagRecW(SQLSMALLINT type, SQLHANDLE h, SQLSMALLINT rec,
                                  SQLWCHAR *state, SQLINTEGER *native, SQLWCHAR *msg,
                                  SQLSMALLINT max, SQLSMALLINT *len)
 {
-    char st[6] = "", buf[2048] = "";
+    struct diag got = { h, "", 0, "" }, *d;
     SQLSMALLINT n = 0;
     SQLLEN w;
     SQLRETURN rc;
     REAL(SQLGetDiagRec, (SQLSMALLINT, SQLHANDLE, SQLSMALLINT, SQLCHAR *, SQLINTEGER *,
                          SQLCHAR *, SQLSMALLINT, SQLSMALLINT *));
 
-    rc = real_SQLGetDiagRec(type, h, rec, (SQLCHAR *)st, native, (SQLCHAR *)buf, sizeof buf, &n);
-    if (SQL_SUCCEEDED(rc) && state)
-        to_w(st, state, 6);
-    rc = give_w(rc, buf, msg, max, 0, &w);
+    rc = real_SQLGetDiagRec(type, h, rec, (SQLCHAR *)got.state, &got.native,
+                            (SQLCHAR *)got.msg, sizeof got.msg, &n);
+    pthread_mutex_lock(&links_lock);
+    d = find_diag(h);
+    if (rec == 1 && SQL_SUCCEEDED(rc)) {
+        if (d == NULL) {
+            d = &diags[next_diag];
+            next_diag = (next_diag + 1) % 16;
+        }
+        *d = got;
+    } else if (rec == 1 && rc == SQL_NO_DATA && d != NULL) {
+        got = *d;
+        rc = SQL_SUCCESS;
+    }
+    pthread_mutex_unlock(&links_lock);
+    if (SQL_SUCCEEDED(rc)) {
+        if (state)
+            to_w(got.state, state, 6);
+        if (native)
+            *native = got.native;
+    }
+    rc = give_w(rc, got.msg, msg, max, 0, &w);
     if (len)
         *len = w;
     return rc;
@@ -1154,93 +1219,55 @@ SQLRETURN SQL_API SQLSetDescFieldW(SQLHDESC desc, SQLSMALLINT rec, SQLSMALLINT f
     return rc;
 }
 
-/* The catalog calls: up to four names, each NULL or given in UTF-8. */
-#define CATALOG(name, ...) \
-    SQLRETURN rc; \
-    REAL(name, (SQLHSTMT, __VA_ARGS__)); \
-    char *a = arg(a_, an), *b = arg(b_, bn), *c = arg(c_, cn), *d = arg(d_, dn)
-#define FREE_NAMES() \
-    free(a); \
-    free(b); \
-    free(c); \
-    free(d); \
-    return rc
-#define U (SQLCHAR *)
-
-SQLRETURN SQL_API SQLTablesW(SQLHSTMT stmt, SQLWCHAR *a_, SQLSMALLINT an, SQLWCHAR *b_,
-                             SQLSMALLINT bn, SQLWCHAR *c_, SQLSMALLINT cn, SQLWCHAR *d_,
-                             SQLSMALLINT dn)
+/* The catalog calls FillSchema makes: their names (NULL stays NULL) go in UTF-8. */
+static void free_names(char **v)
 {
-    CATALOG(SQLTables, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT,
-            SQLCHAR *, SQLSMALLINT);
-    rc = real_SQLTables(stmt, U a, SQL_NTS, U b, SQL_NTS, U c, SQL_NTS, U d, SQL_NTS);
-    FREE_NAMES();
+    int i;
+
+    for (i = 0; i < 4; i++)
+        free(v[i]);
 }
 
-SQLRETURN SQL_API SQLColumnsW(SQLHSTMT stmt, SQLWCHAR *a_, SQLSMALLINT an, SQLWCHAR *b_,
-                              SQLSMALLINT bn, SQLWCHAR *c_, SQLSMALLINT cn, SQLWCHAR *d_,
-                              SQLSMALLINT dn)
+#define NAME(i) (SQLCHAR *)v[i], SQL_NTS
+
+SQLRETURN SQL_API SQLPrimaryKeysW(SQLHSTMT stmt, SQLWCHAR *a, SQLSMALLINT an, SQLWCHAR *b,
+                                  SQLSMALLINT bn, SQLWCHAR *c, SQLSMALLINT cn)
 {
-    CATALOG(SQLColumns, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT,
-            SQLCHAR *, SQLSMALLINT);
-    rc = real_SQLColumns(stmt, U a, SQL_NTS, U b, SQL_NTS, U c, SQL_NTS, U d, SQL_NTS);
-    FREE_NAMES();
+    char *v[4] = { arg(a, an), arg(b, bn), arg(c, cn), NULL };
+    SQLRETURN rc;
+    REAL(SQLPrimaryKeys, (SQLHSTMT, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT, SQLCHAR *,
+                          SQLSMALLINT));
+
+    rc = real_SQLPrimaryKeys(stmt, NAME(0), NAME(1), NAME(2));
+    free_names(v);
+    return rc;
 }
 
-SQLRETURN SQL_API SQLProcedureColumnsW(SQLHSTMT stmt, SQLWCHAR *a_, SQLSMALLINT an,
-                                       SQLWCHAR *b_, SQLSMALLINT bn, SQLWCHAR *c_,
-                                       SQLSMALLINT cn, SQLWCHAR *d_, SQLSMALLINT dn)
+SQLRETURN SQL_API SQLSpecialColumnsW(SQLHSTMT stmt, SQLUSMALLINT type, SQLWCHAR *a,
+                                     SQLSMALLINT an, SQLWCHAR *b, SQLSMALLINT bn, SQLWCHAR *c,
+                                     SQLSMALLINT cn, SQLUSMALLINT scope, SQLUSMALLINT nullable)
 {
-    CATALOG(SQLProcedureColumns, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT, SQLCHAR *,
-            SQLSMALLINT, SQLCHAR *, SQLSMALLINT);
-    rc = real_SQLProcedureColumns(stmt, U a, SQL_NTS, U b, SQL_NTS, U c, SQL_NTS, U d, SQL_NTS);
-    FREE_NAMES();
+    char *v[4] = { arg(a, an), arg(b, bn), arg(c, cn), NULL };
+    SQLRETURN rc;
+    REAL(SQLSpecialColumns, (SQLHSTMT, SQLUSMALLINT, SQLCHAR *, SQLSMALLINT, SQLCHAR *,
+                             SQLSMALLINT, SQLCHAR *, SQLSMALLINT, SQLUSMALLINT,
+                             SQLUSMALLINT));
+
+    rc = real_SQLSpecialColumns(stmt, type, NAME(0), NAME(1), NAME(2), scope, nullable);
+    free_names(v);
+    return rc;
 }
 
-SQLRETURN SQL_API SQLProceduresW(SQLHSTMT stmt, SQLWCHAR *a_, SQLSMALLINT an, SQLWCHAR *b_,
-                                 SQLSMALLINT bn, SQLWCHAR *c_, SQLSMALLINT cn)
-{
-    SQLWCHAR *d_ = NULL;
-    SQLSMALLINT dn = 0;
-    CATALOG(SQLProcedures, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT, SQLCHAR *,
-            SQLSMALLINT);
-    rc = real_SQLProcedures(stmt, U a, SQL_NTS, U b, SQL_NTS, U c, SQL_NTS);
-    FREE_NAMES();
-}
-
-SQLRETURN SQL_API SQLPrimaryKeysW(SQLHSTMT stmt, SQLWCHAR *a_, SQLSMALLINT an, SQLWCHAR *b_,
-                                  SQLSMALLINT bn, SQLWCHAR *c_, SQLSMALLINT cn)
-{
-    SQLWCHAR *d_ = NULL;
-    SQLSMALLINT dn = 0;
-    CATALOG(SQLPrimaryKeys, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT, SQLCHAR *,
-            SQLSMALLINT);
-    rc = real_SQLPrimaryKeys(stmt, U a, SQL_NTS, U b, SQL_NTS, U c, SQL_NTS);
-    FREE_NAMES();
-}
-
-SQLRETURN SQL_API SQLSpecialColumnsW(SQLHSTMT stmt, SQLUSMALLINT type, SQLWCHAR *a_,
-                                     SQLSMALLINT an, SQLWCHAR *b_, SQLSMALLINT bn,
-                                     SQLWCHAR *c_, SQLSMALLINT cn, SQLUSMALLINT scope,
-                                     SQLUSMALLINT nullable)
-{
-    SQLWCHAR *d_ = NULL;
-    SQLSMALLINT dn = 0;
-    CATALOG(SQLSpecialColumns, SQLUSMALLINT, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT,
-            SQLCHAR *, SQLSMALLINT, SQLUSMALLINT, SQLUSMALLINT);
-    rc = real_SQLSpecialColumns(stmt, type, U a, SQL_NTS, U b, SQL_NTS, U c, SQL_NTS, scope,
-                                nullable);
-    FREE_NAMES();
-}
-
-SQLRETURN SQL_API SQLStatisticsW(SQLHSTMT stmt, SQLWCHAR *a_, SQLSMALLINT an, SQLWCHAR *b_,
-                                 SQLSMALLINT bn, SQLWCHAR *c_, SQLSMALLINT cn,
+SQLRETURN SQL_API SQLStatisticsW(SQLHSTMT stmt, SQLWCHAR *a, SQLSMALLINT an, SQLWCHAR *b,
+                                 SQLSMALLINT bn, SQLWCHAR *c, SQLSMALLINT cn,
                                  SQLUSMALLINT unique, SQLUSMALLINT accuracy)
 {
-    SQLWCHAR *d_ = NULL;
-    SQLSMALLINT dn = 0;
-    CATALOG(SQLStatistics, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT, SQLCHAR *,
-            SQLSMALLINT, SQLUSMALLINT, SQLUSMALLINT);
-    rc = real_SQLStatistics(stmt, U a, SQL_NTS, U b, SQL_NTS, U c, SQL_NTS, unique, accuracy);
-    FREE_NAMES();
+    char *v[4] = { arg(a, an), arg(b, bn), arg(c, cn), NULL };
+    SQLRETURN rc;
+    REAL(SQLStatistics, (SQLHSTMT, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT, SQLCHAR *,
+                         SQLSMALLINT, SQLUSMALLINT, SQLUSMALLINT));
+
+    rc = real_SQLStatistics(stmt, NAME(0), NAME(1), NAME(2), unique, accuracy);
+    free_names(v);
+    return rc;
 }
