@@ -2,6 +2,7 @@ Option Strict Off
 Option Explicit On
 Imports dbaccess
 Imports usrGrad
+Imports Microsoft.VisualBasic.Compatibility
 ''' <summary>
 ''' This is the sum screen. It builds the SQL from the grouping list, the range condition and the
 ''' sum column, and shows the result as a grid or a pie chart.
@@ -208,7 +209,7 @@ Friend Class frmSum
                     End If
                 Next i
             End If
-            .Items.Add(strJpName)
+            VB6.SetItemData(lstType, .Items.Add(strJpName), intCols)
         End With
         MakeAndSetSQL()
     End Sub
