@@ -535,20 +535,19 @@ Friend Class frmSumExa
 		Dim strSumKey As String
 		Dim intResult As Short
 		Dim strTmpFileName As String
-		Dim intFreeFileNum, intTmpFileNum As Integer
+		Dim srIni As System.IO.StreamReader, swTmp As System.IO.StreamWriter
 		Dim st As String
 		
 		strTmpFileName = ObjPublic.sInitFilePath & "_tmp"
 		
-		intFreeFileNum = FreeFile
 		intResult = -1
 		On Error GoTo SaveList_ERR_Renamed
-		FileOpen(intFreeFileNum, ObjPublic.sInitFilePath, OpenMode.Input)
+		' The INI file is in the ANSI code page (Shift-JIS); Mono's FileOpen reads and writes only UTF-8.
+		srIni = New System.IO.StreamReader(ObjPublic.sInitFilePath, System.Text.Encoding.Default)
 		On Error Resume Next
 		Kill(strTmpFileName)
 		On Error GoTo SaveList_ERR_INIFILE
-		intTmpFileNum = FreeFile
-		FileOpen(intTmpFileNum, strTmpFileName, OpenMode.Output)
+		swTmp = New System.IO.StreamWriter(strTmpFileName, False, System.Text.Encoding.Default)
 		On Error GoTo SaveList_ERR_TMPFILE
 		
 		strName = Hex(mTblNum)
@@ -556,19 +555,19 @@ Friend Class frmSumExa
 		
 		strKey = "SumTNum( " & strName & " )"
 		
-		Do While Not EOF(intFreeFileNum)
-			st = LineInput(intFreeFileNum)
+		Do While Not srIni.EndOfStream
+			st = srIni.ReadLine()
 			' The match is on the start of the line, so every key of every preset for this table
 			' is removed.
 			If VB.Left(st, Len(strKey)) <> strKey Then
-				PrintLine(intTmpFileNum, st)
+				swTmp.Write(st & vbCrLf)
 			End If
 		Loop 
 		
 		On Error GoTo 0
 		
-		FileClose(intTmpFileNum)
-		FileClose(intFreeFileNum)
+		swTmp.Close()
+		srIni.Close()
 		
 		On Error Resume Next
 		Kill(ObjPublic.sInitFilePath)
@@ -635,9 +634,9 @@ Friend Class frmSumExa
 		Exit Function
 		
 SaveList_ERR_TMPFILE: 
-		FileClose(intTmpFileNum)
+		swTmp.Close()
 SaveList_ERR_INIFILE: 
-		FileClose(intFreeFileNum)
+		srIni.Close()
 SaveList_ERR_Renamed: 
 		SaveList = intResult
 	End Function
