@@ -159,7 +159,7 @@ Friend Class frmInputAdd
 			'１レコード目に移動
 			Call .MoveFirst()
 			'データが存在しない場合は、最初の採番は１が付与される
-			If .EOF Or .BOF Then
+			If .EOF Or .BOF OrElse IsObjectNull(.Field("MAXNUM", -1)) Then
 				lngLastNum = 0
 			Else
 				lngLastNum = .Field("MAXNUM", -1)
