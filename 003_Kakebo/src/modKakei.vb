@@ -1983,7 +1983,7 @@ return_normaly:
         Dim skipRec As Boolean
         Dim blnWkResult As Boolean
         Dim blnIsColDefLine As Boolean
-        Dim lnFileNum As Integer
+        Dim srIn As StreamReader = Nothing
         Dim lngResult As Long
         Dim lngValue As Long
         Dim sTextProced As String
@@ -1992,21 +1992,20 @@ return_normaly:
         Dim sColNum As String
         Dim sDestCurLine As String
         Dim sVBOldFilePath As String
-        Dim nDestFileNum As Integer
+        Dim swOut As StreamWriter = Nothing
 
         Dim strTestCurLine As String
         Dim strTestCurLine_Long As Long
 
         sVBOldFilePath = ObjPublic.sInitFilePath & "_tmp"
 
-        lnFileNum = FreeFile()
+        ' The file is Shift-JIS, as CreateDefIni writes it (FileOpen reads and writes UTF-8 under Mono).
         On Error GoTo return_normaly
-        FileOpen(lnFileNum, ObjPublic.sInitFilePath, OpenMode.Input)
+        srIn = New StreamReader(ObjPublic.sInitFilePath, System.Text.Encoding.GetEncoding("SJIS"))
         On Error Resume Next
         If File.Exists(sVBOldFilePath) = True Then Kill(sVBOldFilePath)
         On Error GoTo Err_Handler_1
-        nDestFileNum = FreeFile()
-        FileOpen(nDestFileNum, sVBOldFilePath, OpenMode.Output)
+        swOut = New StreamWriter(sVBOldFilePath, False, System.Text.Encoding.GetEncoding("SJIS"))
         '''''エラートラップ設定！
         On Error GoTo 0
 
@@ -2018,8 +2017,8 @@ return_normaly:
         ' by that section's exact header and cleared by the next line starting with "[".
         skipRec = False
 
-        While EOF(lnFileNum) = False
-            sSourceFileCurLinePart = LineInput(lnFileNum)
+        While srIn.Peek() >= 0
+            sSourceFileCurLinePart = srIn.ReadLine()
 
             ' 行末の CR 削除
             strTestCurLine = (sSourceFileCurLinePart).Trim(ControlChars.Cr)
@@ -2096,22 +2095,22 @@ return_normaly:
                         ' With nColNum 3 and lngWidth 120, the line is the prefix, "03", the width
                         ' key and "=" followed by "120" in quotes.
                         sDestCurLine = strTestDBver30D & sColNum & strTestDBver & """" & lngWidth.ToString & """"
-                        PrintLine(nDestFileNum, sDestCurLine)
+                        swOut.WriteLine(sDestCurLine)
                         blnWkResult = True
                     End If
                 End If
             End If
 
             If (blnWkResult = False) Then
-                PrintLine(nDestFileNum, sSourceFileCurLinePart)
+                swOut.WriteLine(sSourceFileCurLinePart)
             Else
                 blnWkResult = False
             End If
         End While
         On Error GoTo 0
 
-        FileClose(nDestFileNum) ' （愛しの）しょっぱいのクローズ…
-        FileClose(lnFileNum) ' （愛しの）しょっぱいのクローズ…
+        swOut.Close() ' （愛しの）しょっぱいのクローズ…
+        srIn.Close() ' （愛しの）しょっぱいのクローズ…
 
         On Error Resume Next
         ' The settings file is deleted before the new copy is placed, and errors are ignored. No
@@ -2124,7 +2123,7 @@ return_normaly:
         Exit Function
 Err_Handler_1:
         'しょっぱいファイルのクローズ
-        FileClose(lnFileNum) ' （愛しの）しょっぱいのクローズ…
+        srIn.Close() ' （愛しの）しょっぱいのクローズ…
 return_normaly:
     End Function
     Public Sub SetColType(ByVal nCol As Long, ByVal enmDataType As enmDataType, ByVal ufgCtl As NewFlg.usrFlg)
