@@ -97,7 +97,7 @@ Friend Class frmInputAdd
 			.JoinTrans(ObjDBAccess, nTransNo)
 			'ソート項目追加
 			.SetSortCol((strKeyName))
-			Call SortUfg(-1, mCols(lngTgtKeyNum).eDataType)
+			Call SortUfg(-1, mCols(lngTgtKeyNum).eDataType, False, False)
 			.GetRecordSet_empty(ObjPublic.TableSectionName(mTblNum))
 			.MoveFirst()
 		End With
