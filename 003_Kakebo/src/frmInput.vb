@@ -647,7 +647,7 @@ Partial Friend Class frmInput
         mnuEditCut_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub tsbtnEditCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsbtnEditCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnEditCopy.Click
         mnuEditCopy_Click(Nothing, Nothing)
     End Sub
 
