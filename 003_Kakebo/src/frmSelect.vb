@@ -72,7 +72,7 @@ Friend Class frmSelect
     Private Sub frmSelect_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         'CTRL + F5
-        If e.Control = True And e.KeyValue = System.Windows.Forms.Keys.F5 Then
+        If e.Control = True And e.KeyCode = System.Windows.Forms.Keys.F5 Then
             Dim arFrm As ArrayList = ObjPublic.GetForms()
             For Each frm As System.Windows.Forms.Form In arFrm
                 If TypeOf frm Is frmSQLExcec Then
