@@ -251,6 +251,8 @@ Partial Friend Class frmInput
                             Exit Do
                         End If
                     Case DialogResult.No
+                        ' The changes are given up, so the Close that follows FrmMeUnload does not ask again.
+                        usrFlg.IsCellsChanged = False
                         Exit Do
                     Case DialogResult.Cancel
                         Cancel = True
