@@ -573,6 +573,11 @@ Partial Friend Class frmInput
                 e.Handled = True
         End Select
     End Sub
+    Private Sub tsTxtSearch_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsTxtSearch.TextChanged
+        ' Load disables search navigation until there is text to search for (F3, Shift+F3).
+        mnuEditSearchDown.Enabled = (tsTxtSearch.Text <> "")
+        mnuEditSearchUp.Enabled = (tsTxtSearch.Text <> "")
+    End Sub
     Private Sub tsbtnSeekUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnSeekUp.Click
         mnuEditSearchUp_Click(Nothing, Nothing)
     End Sub
