@@ -1471,10 +1471,10 @@ Partial Friend Class frmInput
                     If .blUnique Then
                         '重複なし
 
-                        SortUfg(mFrCols(TmpCol1).ipointx, .eDataType, , True)
+                        SortUfg(mFrCols(TmpCol1).ipointx, .eFrColDataType, , True)
 
                         With usrFlg
-                            For eff = 0 To CShort(.MaxRow - 1)
+                            For eff = 0 To CShort(.MaxRow - 2)
                                 csn1 = .Field(eff, mFrCols(TmpCol1).ipointx)
                                 csn2 = .Field(eff + 1, mFrCols(TmpCol1).ipointx)
 
