@@ -222,7 +222,7 @@ Friend Class frmInputAdd
         With usrFlg
 
             'スプレッド上の主キー項目を順にチェック
-            For lngcnum = 0 To .MaxRow - 2
+            For lngcnum = 0 To .MaxRow - 1
 
                 'データを取得
                 Dim v As Object = .Field(lngcnum, nColNo)
