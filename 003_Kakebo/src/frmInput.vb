@@ -251,6 +251,8 @@ Partial Friend Class frmInput
                             Exit Do
                         End If
                     Case DialogResult.No
+                        ' The changes are given up, so the Close that follows FrmMeUnload does not ask again.
+                        usrFlg.IsCellsChanged = False
                         Exit Do
                     Case DialogResult.Cancel
                         Cancel = True
@@ -571,6 +573,11 @@ Partial Friend Class frmInput
                 e.Handled = True
         End Select
     End Sub
+    Private Sub tsTxtSearch_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsTxtSearch.TextChanged
+        ' Load disables search navigation until there is text to search for (F3, Shift+F3).
+        mnuEditSearchDown.Enabled = (tsTxtSearch.Text <> "")
+        mnuEditSearchUp.Enabled = (tsTxtSearch.Text <> "")
+    End Sub
     Private Sub tsbtnSeekUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnSeekUp.Click
         mnuEditSearchUp_Click(Nothing, Nothing)
     End Sub
@@ -647,7 +654,7 @@ Partial Friend Class frmInput
         mnuEditCut_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub tsbtnEditCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsbtnEditCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnEditCopy.Click
         mnuEditCopy_Click(Nothing, Nothing)
     End Sub
 
@@ -1464,10 +1471,10 @@ Partial Friend Class frmInput
                     If .blUnique Then
                         '重複なし
 
-                        SortUfg(mFrCols(TmpCol1).ipointx, .eDataType, , True)
+                        SortUfg(mFrCols(TmpCol1).ipointx, .eFrColDataType, , True)
 
                         With usrFlg
-                            For eff = 0 To CShort(.MaxRow - 1)
+                            For eff = 0 To CShort(.MaxRow - 2)
                                 csn1 = .Field(eff, mFrCols(TmpCol1).ipointx)
                                 csn2 = .Field(eff + 1, mFrCols(TmpCol1).ipointx)
 
@@ -2783,7 +2790,7 @@ Partial Friend Class frmInput
             ' InpListMaking ends the list at any entry that is not longer than the prefix. An
             ' entry equal to the prefix must therefore be added here, or it would end the list at
             ' once.
-            If .mstrCoreText = Bf Then
+            If Bf IsNot Nothing AndAlso .mstrCoreText = Bf Then
                 '追加
                 .marList.Add(Bf)
                 .mnColAddIndex += 1

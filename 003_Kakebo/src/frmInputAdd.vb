@@ -97,7 +97,7 @@ Friend Class frmInputAdd
 			.JoinTrans(ObjDBAccess, nTransNo)
 			'ソート項目追加
 			.SetSortCol((strKeyName))
-			Call SortUfg(-1, mCols(lngTgtKeyNum).eDataType)
+			Call SortUfg(-1, mCols(lngTgtKeyNum).eDataType, False, False)
 			.GetRecordSet_empty(ObjPublic.TableSectionName(mTblNum))
 			.MoveFirst()
 		End With
@@ -159,7 +159,7 @@ Friend Class frmInputAdd
 			'１レコード目に移動
 			Call .MoveFirst()
 			'データが存在しない場合は、最初の採番は１が付与される
-			If .EOF Or .BOF Then
+			If .EOF Or .BOF OrElse IsObjectNull(.Field("MAXNUM", -1)) Then
 				lngLastNum = 0
 			Else
 				lngLastNum = .Field("MAXNUM", -1)
@@ -222,7 +222,7 @@ Friend Class frmInputAdd
         With usrFlg
 
             'スプレッド上の主キー項目を順にチェック
-            For lngcnum = 0 To .MaxRow - 2
+            For lngcnum = 0 To .MaxRow - 1
 
                 'データを取得
                 Dim v As Object = .Field(lngcnum, nColNo)
