@@ -4,7 +4,7 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 
 PACKAGES="mono-runtime mono-devel libmono-system-windows-forms4.0-cil libmono-system-data4.0-cil
-  xvfb xauth unixodbc unixodbc-dev libsqliteodbc locales gcc"
+  xvfb xauth openbox xcompmgr unixodbc unixodbc-dev libsqliteodbc locales gcc"
 missing=""
 for p in $PACKAGES; do dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"; done
 if [ -n "$missing" ]; then
