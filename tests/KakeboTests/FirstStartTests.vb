@@ -38,19 +38,12 @@ Public Class FirstStartTests
         Dim objBunr As clsPublic.clsTableInf = clsPublic.clsTableInf.GetTblInf(arTbls, 2)
         Dim objDb As New clsDBAccess
         objDb.Connect(objPub.sDBPath)
-        Dim objRs = OpenRecords(objDb, objBunr.strName)
-        objRs.AddNew()
-        objRs.RowEdit()
-        objRs.Field("bunr_no") = 1
-        objRs.Field("bunr_namae") = "食費"
-        objRs.RowUpDate()
-        objRs.BatchUpdate()
-        objRs.CloseRecordSet()
+        TestData.AddRow(objDb, objBunr.strName, "bunr_no", 1, "bunr_namae", "食費")
 
         objBunr.typCols(2).iChkInputTxtLen = 40
         Assert.True(objDb.ExecQry("ALTER TABLE [" & objBunr.strName & "] ALTER COLUMN " & modMdb.GetColBuildSql(objBunr, 2, False)))
 
-        objRs = OpenRecords(objDb, objBunr.strName)
+        Dim objRs = OpenRecords(objDb, objBunr.strName)
         Assert.Equal(1, objRs.RowCount)
         Assert.Equal("食費", objRs.Field("bunr_namae", 0))
         objRs.CloseRecordSet()

@@ -19,14 +19,15 @@ Public Class SumTests
         modKakei.GetSectionName(mobjPub)
         modKakei.ObjDBAccess = New dbaccess.clsDBAccess()
         Assert.True(modKakei.ObjDBAccess.Connect(mobjPub.sDBPath))
-        For Each strSql As String In {
-            "insert into bunr_tbl values (1, '食費')", "insert into bunr_tbl values (2, '日用品')",
-            "insert into shina_tbl values (1, 'パン')", "insert into hito_tbl values (1, '太郎')",
-            "insert into buy_tbl (buy_no, buy_year, buy_month, buy_day, buy_bunruino, buy_naiyouno, buy_kinaaku, buy_shiyousyano) values (1, '2026', 1, 5, 1, 1, 300, 1)",
-            "insert into buy_tbl (buy_no, buy_year, buy_month, buy_day, buy_bunruino, buy_naiyouno, buy_kinaaku, buy_shiyousyano) values (2, '2026', 1, 6, 1, 1, 200, 1)",
-            "insert into buy_tbl (buy_no, buy_year, buy_month, buy_day, buy_bunruino, buy_naiyouno, buy_kinaaku, buy_shiyousyano) values (3, '2026', 2, 1, 2, 1, 500, 1)",
-            "insert into buy_tbl (buy_no, buy_year, buy_month, buy_day, buy_bunruino, buy_naiyouno, buy_kinaaku, buy_shiyousyano) values (4, '2025', 12, 30, 2, 1, 450, 1)"}
-            modKakei.ObjDBAccess.ExecQry(strSql)
+        Dim objDb As dbaccess.clsDBAccess = modKakei.ObjDBAccess
+        TestData.AddRow(objDb, "bunr_tbl", "bunr_no", 1, "bunr_namae", "食費")
+        TestData.AddRow(objDb, "bunr_tbl", "bunr_no", 2, "bunr_namae", "日用品")
+        TestData.AddRow(objDb, "shina_tbl", "shina_no", 1, "shina_name", "パン")
+        TestData.AddRow(objDb, "hito_tbl", "hito_no", 1, "hito_name", "太郎")
+        For Each arBuy As Object() In {New Object() {1, "2026", 1, 5, 1, 300}, New Object() {2, "2026", 1, 6, 1, 200},
+                                       New Object() {3, "2026", 2, 1, 2, 500}, New Object() {4, "2025", 12, 30, 2, 450}}
+            TestData.AddRow(objDb, "buy_tbl", "buy_no", arBuy(0), "buy_year", arBuy(1), "buy_month", arBuy(2), "buy_day", arBuy(3),
+                            "buy_bunruino", arBuy(4), "buy_naiyouno", 1, "buy_kinaaku", arBuy(5), "buy_shiyousyano", 1)
         Next
     End Sub
 

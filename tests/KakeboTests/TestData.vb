@@ -16,4 +16,18 @@ Friend Module TestData
         modKakei.ObjPublic = objPub
         Return objPub
     End Function
+
+    ''' <summary>Stores one row as the program does, through clsDBRecord: field name, value, field name, value...</summary>
+    Friend Sub AddRow(ByVal objDb As dbaccess.clsDBAccess, ByVal strTbl As String, ByVal ParamArray arFields() As Object)
+        Dim objRs As New dbaccess.clsDBRecord(objDb, AddressOf frmDBMaintain.RetObjDiff)
+        objRs.GetRecordSet(strTbl)
+        objRs.AddNew()
+        objRs.RowEdit()
+        For n As Integer = 0 To arFields.Length - 1 Step 2
+            objRs.Field(CStr(arFields(n))) = arFields(n + 1)
+        Next
+        objRs.RowUpDate()
+        objRs.BatchUpdate()
+        objRs.CloseRecordSet()
+    End Sub
 End Module
