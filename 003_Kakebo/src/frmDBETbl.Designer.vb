@@ -267,7 +267,6 @@ Partial Class frmDBETbl
         '
         'tosToolBar.TopToolStripPanel
         '
-        Me.tosToolBar.TopToolStripPanel.BackColor = System.Drawing.Color.Transparent
         Me.tosToolBar.TopToolStripPanel.Controls.Add(Me.tosTblName)
         Me.tosToolBar.TopToolStripPanel.Controls.Add(Me.tosColEdit)
         Me.tosToolBar.TopToolStripPanel.Controls.Add(Me.tosColName)

@@ -1408,14 +1408,21 @@ Public Class frmDBETbl
         tscmdColEditL.Image = My.Resources.IMG_ALLOWL
         tscmdColEditR.Image = My.Resources.IMG_ALLOWR
 
+        ' Mono lays out a ToolStripTextBox at its preferred width, which is 0, so the boxes get the
+        ' designer's widths as minimum widths.
+        tsTxtTableNameJP.TextBox.MinimumSize = New Size(150, 0)
+        tstxtColNameJP.TextBox.MinimumSize = New Size(150, 0)
         With tstxtTableName.TextBox
             .ImeMode = System.Windows.Forms.ImeMode.Disable 'IME off
+            .MinimumSize = New Size(100, 0)
         End With
         With tstxtColName.TextBox
             .ImeMode = System.Windows.Forms.ImeMode.Disable 'IME off
+            .MinimumSize = New Size(100, 0)
         End With
         With tstxtColTypeSize.TextBox
             .ImeMode = System.Windows.Forms.ImeMode.Disable 'IME off
+            .MinimumSize = New Size(70, 0)
         End With
 
         With dgvPreview
