@@ -12,7 +12,8 @@ if [ -z "${DISPLAY:-}" ]; then
   trap 'kill $xvfb 2>/dev/null || true' EXIT
   sleep 1
 fi
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: *//')
+runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 status=0
 mono "$runner" tests/KakeboTests/bin/Release/KakeboTests.dll -noshadow -parallel none | tee /tmp/kakebo-tests.log || status=$?
 # The closing line in the plain form: N passed, N failed.
