@@ -328,9 +328,10 @@ MdbRebuildFailure:
                 .MoveFirst()
             End With
             If frmProg IsNot Nothing Then
-                ' The inner bar, index 1, runs from 1 to this table's row count.
-                frmProg.SetPrgressSetting(1, 1, objWkRs.RowCount, objTbl.strNameJP & "のデータをコピー中...")
-                frmProg.SetValue(1, 1)
+                ' The inner bar, index 1, runs from 0 to this table's row count, so an empty table
+                ' gives a valid range too.
+                frmProg.SetPrgressSetting(1, 0, objWkRs.RowCount, objTbl.strNameJP & "のデータをコピー中...")
+                frmProg.SetValue(1, 0)
 
                 ' Abort is checked before each table. DoEvents lets a click on the progress form's
                 ' abort button be handled.
