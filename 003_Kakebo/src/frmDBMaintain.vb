@@ -896,11 +896,11 @@ FINSUB:
         Else
             strKEY = strINI_KEYS(6)
         End If
-        ' The size passed is 30, so at most 29 characters of the value are read, although the
-        ' buffer holds 255. "0" is the default text.
+        ' The whole 255-character buffer is offered, so a long folder is read back whole. "0"
+        ' is the default text.
         intRes = Win32Wrap.GetPrivateProfileString( _
                     strINI_KEYS(0), _
-                    strKEY, "0", strbuff2, 30, objPubForIni.sInitFilePath)
+                    strKEY, "0", strbuff2, 255, objPubForIni.sInitFilePath)
         strKEY = Nothing
         ' The value ends at the first null character.
         intIndex = InStr(strbuff2, sNull)
