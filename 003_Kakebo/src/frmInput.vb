@@ -893,8 +893,9 @@ Partial Friend Class frmInput
                     '全データ数の取得
 
                     usrFlg.InputColMax(mFrCols(i).ipointx) = CntD
-                    ' InputSW 1 turns suggestions on for this grid column, 0 turns them off.
-                    usrFlg.InputSW(mFrCols(i).ipointx) = 1
+                    ' InputSW 1 turns suggestions on for this grid column, 0 turns them off. A lookup
+                    ' table without rows has no words to suggest.
+                    usrFlg.InputSW(mFrCols(i).ipointx) = IIf(CntD > 0, 1, 0)
                 End With
             Else
                 usrFlg.InputColMax(mFrCols(i).ipointx) = 0
