@@ -155,9 +155,10 @@ Public Class InputTests
     <Fact>
     Public Sub CompletionListOffersTheWordsOfALookupColumn()
         Dim objPub As clsPublic = NewDb()
-        ' With every lookup table still empty the list finds no word and shows nothing.
+        ' With every lookup table still empty there is no word to complete, and the list finds none.
         Dim frm As New EditForm()
         frm.Open(1)
+        Assert.Equal(0, frm.Grid.InputSW(frm.ColOf("buy_naiyouno")))
         CallPrivate(frm, "InpListCoreStrChanged", "", frm.ColOf("buy_naiyouno"), 1, False)
         frm.Close()
 
@@ -166,6 +167,7 @@ Public Class InputTests
         frm.Open(1)
         ' The grid passes the place of the first word that starts with what was typed.
         Dim nCol As Integer = frm.ColOf("buy_naiyouno")
+        Assert.Equal(1, frm.Grid.InputSW(nCol))
         Dim nTop As Integer = 1
         Do Until frm.Grid.InputCol(nCol, nTop).StartsWith("パ")
             nTop += 1
