@@ -4,12 +4,6 @@ Imports clsDBRecord = dbaccess.clsDBRecord
 Imports Xunit
 
 Public Class FirstStartTests
-    Private Shared Function OpenRecords(ByVal objDb As clsDBAccess, ByVal strTbl As String) As clsDBRecord
-        Dim objRs As New clsDBRecord(objDb, AddressOf frmDBMaintain.RetObjDiff)
-        objRs.GetRecordSet(strTbl)
-        Return objRs
-    End Function
-
     <Fact>
     Public Sub FirstStartCreatesTheIniAndEveryTableEmpty()
         Dim objPub As clsPublic = TestData.NewPublic()
@@ -22,7 +16,7 @@ Public Class FirstStartTests
         Dim objDb As New clsDBAccess
         Assert.True(objDb.Connect(objPub.sDBPath))
         For nTbl As Integer = 1 To arTbls.Count - 1
-            Dim objRs = OpenRecords(objDb, clsPublic.clsTableInf.GetTblInf(arTbls, nTbl).strName)
+            Dim objRs = TestData.OpenRecords(objDb, clsPublic.clsTableInf.GetTblInf(arTbls, nTbl).strName)
             Assert.Equal(0, objRs.RowCount)
             objRs.CloseRecordSet()
         Next
@@ -43,7 +37,7 @@ Public Class FirstStartTests
         objBunr.typCols(2).iChkInputTxtLen = 40
         Assert.True(objDb.ExecQry("ALTER TABLE [" & objBunr.strName & "] ALTER COLUMN " & modMdb.GetColBuildSql(objBunr, 2, False)))
 
-        Dim objRs = OpenRecords(objDb, objBunr.strName)
+        Dim objRs = TestData.OpenRecords(objDb, objBunr.strName)
         Assert.Equal(1, objRs.RowCount)
         Assert.Equal("食費", objRs.Field("bunr_namae", 0))
         objRs.CloseRecordSet()

@@ -219,6 +219,19 @@ Friend Interface IInput
     Function ColOf(ByVal strField As String) As Integer
 End Interface
 
+Friend Module IInputCols
+    ' The grid column a user types into: the lookup text column for a lookup key.
+    Friend Function ColOf(ByVal mCols() As modKakei.typRecordDataType, ByVal mFrCols() As modKakei.typRecordDataType, ByVal strField As String) As Integer
+        For i As Integer = 1 To UBound(mFrCols)
+            If mCols(mFrCols(i).iFrColNumber).sFieldName = strField Then Return mFrCols(i).ipointx
+        Next
+        For i As Integer = 1 To UBound(mCols)
+            If mCols(i).sFieldName = strField Then Return mCols(i).ipointx
+        Next
+        Return -1
+    End Function
+End Module
+
 ''' <summary>The grid and its columns, which the form keeps protected.</summary>
 Friend Class EditForm
     Inherits frmInput
@@ -234,15 +247,8 @@ Friend Class EditForm
             Return usrFlg
         End Get
     End Property
-    ' The grid column a user types into: the lookup text column for a lookup key.
     Friend Function ColOf(ByVal strField As String) As Integer Implements IInput.ColOf
-        For i As Integer = 1 To UBound(mFrCols)
-            If mCols(mFrCols(i).iFrColNumber).sFieldName = strField Then Return mFrCols(i).ipointx
-        Next
-        For i As Integer = 1 To UBound(mCols)
-            If mCols(i).sFieldName = strField Then Return mCols(i).ipointx
-        Next
-        Return -1
+        Return IInputCols.ColOf(mCols, mFrCols, strField)
     End Function
 End Class
 
@@ -261,12 +267,6 @@ Friend Class AddForm
         End Get
     End Property
     Friend Function ColOf(ByVal strField As String) As Integer Implements IInput.ColOf
-        For i As Integer = 1 To UBound(mFrCols)
-            If mCols(mFrCols(i).iFrColNumber).sFieldName = strField Then Return mFrCols(i).ipointx
-        Next
-        For i As Integer = 1 To UBound(mCols)
-            If mCols(i).sFieldName = strField Then Return mCols(i).ipointx
-        Next
-        Return -1
+        Return IInputCols.ColOf(mCols, mFrCols, strField)
     End Function
 End Class

@@ -27,7 +27,7 @@ Public Class TableEditorTests
         Assert.True(modKakei.PrepareDefaultMdbIni(True, mobjPub))
         Dim objDb As New clsDBAccess
         objDb.Connect(mobjPub.sDBPath)
-        Dim objRs As clsDBRecord = OpenRecords(objDb, "buy_tbl")
+        Dim objRs As clsDBRecord = TestData.OpenRecords(objDb, "buy_tbl")
         For nNo As Integer = 1 To 3
             objRs.AddNew()
             objRs.RowEdit()
@@ -63,12 +63,6 @@ Public Class TableEditorTests
                      .Where(Function(f) f.FieldType Is GetType(String)).Select(Function(f) f.GetValue(frmBox))))
         frmBox.DialogResult = If(manAnswers.Count > 0, manAnswers.Dequeue(), DialogResult.OK)
     End Sub
-
-    Private Shared Function OpenRecords(ByVal objDb As clsDBAccess, ByVal strTbl As String) As clsDBRecord
-        Dim objRs As New clsDBRecord(objDb, AddressOf frmDBMaintain.RetObjDiff)
-        objRs.GetRecordSet(strTbl)
-        Return objRs
-    End Function
 
     Private Shared Function GetField(ByVal obj As Object, ByVal strName As String) As Object
         Return obj.GetType().GetField(strName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(obj)
@@ -132,7 +126,7 @@ Public Class TableEditorTests
     Private Function ReadTable(ByVal strTbl As String, ByRef nRows As Integer) As Dictionary(Of String, Integer)
         Dim objDb As New clsDBAccess
         objDb.Connect(mobjPub.sDBPath)
-        Dim objRs As clsDBRecord = OpenRecords(objDb, strTbl)
+        Dim objRs As clsDBRecord = TestData.OpenRecords(objDb, strTbl)
         nRows = objRs.RowCount
         objRs.CloseRecordSet()
         objRs.GetRecordSet_empty(strTbl)
@@ -229,7 +223,7 @@ Public Class TableEditorTests
         Assert.Contains(typCols, Function(c) c.sFieldName = "buy_payment" AndAlso c.sJPName = "支払方法" AndAlso c.Visible)
         Dim objDb As New clsDBAccess
         objDb.Connect(mobjPub.sDBPath)
-        Dim objRs As clsDBRecord = OpenRecords(objDb, "buy_tbl")
+        Dim objRs As clsDBRecord = TestData.OpenRecords(objDb, "buy_tbl")
         objRs.AddNew()
         objRs.RowEdit()
         objRs.Field("buy_no") = 4

@@ -17,10 +17,16 @@ Friend Module TestData
         Return objPub
     End Function
 
-    ''' <summary>Stores one row as the program does, through clsDBRecord: field name, value, field name, value...</summary>
-    Friend Sub AddRow(ByVal objDb As dbaccess.clsDBAccess, ByVal strTbl As String, ByVal ParamArray arFields() As Object)
+    ''' <summary>A table's rows as the program reads them.</summary>
+    Friend Function OpenRecords(ByVal objDb As dbaccess.clsDBAccess, ByVal strTbl As String) As dbaccess.clsDBRecord
         Dim objRs As New dbaccess.clsDBRecord(objDb, AddressOf frmDBMaintain.RetObjDiff)
         objRs.GetRecordSet(strTbl)
+        Return objRs
+    End Function
+
+    ''' <summary>Stores one row as the program does, through clsDBRecord: field name, value, field name, value...</summary>
+    Friend Sub AddRow(ByVal objDb As dbaccess.clsDBAccess, ByVal strTbl As String, ByVal ParamArray arFields() As Object)
+        Dim objRs As dbaccess.clsDBRecord = OpenRecords(objDb, strTbl)
         objRs.AddNew()
         objRs.RowEdit()
         For n As Integer = 0 To arFields.Length - 1 Step 2
