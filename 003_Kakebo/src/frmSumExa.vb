@@ -542,12 +542,12 @@ Friend Class frmSumExa
 		
 		intResult = -1
 		On Error GoTo SaveList_ERR_Renamed
-		' The INI file is in the ANSI code page (Shift-JIS); Mono's FileOpen reads and writes only UTF-8.
-		srIni = New System.IO.StreamReader(ObjPublic.sInitFilePath, System.Text.Encoding.Default)
+		' The file is Shift-JIS, as CreateDefIni writes it (FileOpen reads and writes UTF-8 under Mono).
+		srIni = New System.IO.StreamReader(ObjPublic.sInitFilePath, System.Text.Encoding.GetEncoding("SJIS"))
 		On Error Resume Next
 		Kill(strTmpFileName)
 		On Error GoTo SaveList_ERR_INIFILE
-		swTmp = New System.IO.StreamWriter(strTmpFileName, False, System.Text.Encoding.Default)
+		swTmp = New System.IO.StreamWriter(strTmpFileName, False, System.Text.Encoding.GetEncoding("SJIS"))
 		On Error GoTo SaveList_ERR_TMPFILE
 		
 		strName = Hex(mTblNum)
