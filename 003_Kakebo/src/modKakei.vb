@@ -1066,7 +1066,7 @@ NoCol:
         Dim blnIsColDefLine As Boolean
         Dim bln30E_Chenged As Boolean
         Dim nResult As Integer
-        Dim lnFileNum As Integer
+        Dim srIn As StreamReader = Nothing
         ' Only 50 of the 255 characters are offered to the API.
         Dim sTblName As String = New String(ControlChars.NullChar, 255)
         Dim lngResult As Long
@@ -1080,7 +1080,7 @@ NoCol:
         Dim sTextTest As String
         Dim sDestCurLine As String
         Dim sVBOldFilePath As String
-        Dim nDestFileNum As Integer
+        Dim swOut As StreamWriter = Nothing
 
         nResult = Win32Wrap.GetPrivateProfileString(strINI_KEYS(0), strINI_KEYS(1), "none", _
                                       sTblName, 50, ObjPublic.sInitFilePath)
@@ -1108,17 +1108,16 @@ NoCol:
         ' after the whole input has been read.
         sVBOldFilePath = ObjPublic.sInitFilePath & "_tmp"
 
-        lnFileNum = FreeFile()
+        ' The file is Shift-JIS, as CreateDefIni writes it (FileOpen reads and writes UTF-8 under Mono).
         ' If the settings file cannot be opened, the function returns False and nothing is
         ' changed.
         On Error GoTo return_normaly
-        FileOpen(lnFileNum, ObjPublic.sInitFilePath, OpenMode.Input)
+        srIn = New StreamReader(ObjPublic.sInitFilePath, System.Text.Encoding.GetEncoding("SJIS"))
         On Error Resume Next
         If File.Exists(sVBOldFilePath) Then Kill(sVBOldFilePath)
         ' If the output file cannot be created, only the input file is closed before returning.
         On Error GoTo Err_Handler_1
-        nDestFileNum = FreeFile()
-        FileOpen(nDestFileNum, sVBOldFilePath, OpenMode.Output)
+        swOut = New StreamWriter(sVBOldFilePath, False, System.Text.Encoding.GetEncoding("SJIS"))
         On Error GoTo 0
 
         Dim strTestCurLine As String
@@ -1128,8 +1127,8 @@ NoCol:
         Dim sTestDBver As String = strINI_KEYS(12) & "="
         blnTblSectonJustRead = False
 
-        While EOF(lnFileNum) = False
-            sSourceFileCurLinePart = LineInput(lnFileNum)
+        While srIn.Peek() >= 0
+            sSourceFileCurLinePart = srIn.ReadLine()
 
             ' 行末の CR 削除
             strTestCurLine = (sSourceFileCurLinePart).Trim(ControlChars.Cr)
@@ -1205,7 +1204,7 @@ NoCol:
                     ' converted value in quotes.
                     sDestCurLine = sTestDBver30D & sColNum & strINI_KEYS(21) & "=""" & lngValue.ToString() & """"
 
-                    PrintLine(nDestFileNum, sDestCurLine)
+                    swOut.WriteLine(sDestCurLine)
                     bln30E_Chenged = True
                 End If
 
@@ -1213,13 +1212,13 @@ NoCol:
 
             If (bln30E_Chenged = False) Then
 
-                PrintLine(nDestFileNum, sSourceFileCurLinePart)
+                swOut.WriteLine(sSourceFileCurLinePart)
 
                 ' This is True only on the line that is the header section itself, so the version
                 ' key is written directly after that header.
                 If (blnTblSectonJustRead = True) Then
                     Dim sResultText As String = strINI_KEYS(1) & "=" & strINI_KEYS(3)
-                    PrintLine(nDestFileNum, sResultText)
+                    swOut.WriteLine(sResultText)
                 End If
             End If
 
@@ -1228,8 +1227,8 @@ NoCol:
         End While
         On Error GoTo 0
 
-        FileClose(nDestFileNum) ' （愛しの）しょっぱいのクローズ…
-        FileClose(lnFileNum) ' （愛しの）しょっぱいのクローズ…
+        swOut.Close() ' （愛しの）しょっぱいのクローズ…
+        srIn.Close() ' （愛しの）しょっぱいのクローズ…
 
 
         On Error Resume Next
@@ -1243,7 +1242,7 @@ NoCol:
         Exit Function
 Err_Handler_1:
         'しょっぱいファイルのクローズ
-        FileClose(lnFileNum) ' （愛しの）しょっぱいのクローズ…
+        srIn.Close() ' （愛しの）しょっぱいのクローズ…
 return_normaly:
 
     End Function
