@@ -46,4 +46,22 @@ Public Class IniTests
             Next
         Next
     End Sub
+
+    <Fact>
+    Public Sub IniWithoutTheVersionKeyIsConvertedAtStartKeepingItsJapaneseNames()
+        Dim objPub As clsPublic = TestData.NewPublic()
+        modKakei.PrepareDefaultMdbIni(True, objPub)
+        Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding("SJIS")
+        ' As the earlier version wrote it: no version key, widths as CellHeight in tenths.
+        IO.File.WriteAllLines(objPub.sInitFilePath, IO.File.ReadAllLines(objPub.sInitFilePath, enc) _
+            .Where(Function(s) Not s.StartsWith("DBVER=")).Select(Function(s) s.Replace(" )CellWidth=""100""", " )CellHeight=""1000""")), enc)
+
+        GetType(modKakei).GetMethod("InitApp_2nd", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).Invoke(Nothing, Nothing)
+        modKakei.GetSectionName(objPub)
+
+        Dim astrLines() As String = IO.File.ReadAllLines(objPub.sInitFilePath, enc)
+        Assert.Equal("DBVER=VB2008EXPRESS", astrLines(1))
+        Assert.Contains("COL( 01 )CellWidth=""100""", astrLines)
+        Assert.Equal("購入テーブル", modKakei.GetTableJPName(objPub.TableSectionName(1), objPub))
+    End Sub
 End Class
