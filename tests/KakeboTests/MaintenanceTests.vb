@@ -138,8 +138,11 @@ Public Class MaintenanceTests
         Assert.True(File.Exists(Path.Combine(strDir, "backup.ini")))
         Assert.Contains("DBBackup_LastDirDone=" & strDir, IniLines())
 
-        ' What the reset does after its three confirmations.
-        Assert.True(modKakei.PrepareDefaultMdbIni(True, Nothing))
+        ' The reset, with its three confirmations (and a ten-second pause before each of the last two).
+        Using ans As New Answers(DialogResult.Yes, DialogResult.Yes, DialogResult.Yes, DialogResult.OK)
+            Click(mfrmMaint, "cmdDbReset_Click")
+            Assert.Equal("全データの初期化が終わりました。", ans.Messages.Last())
+        End Using
         Assert.Equal("", Rows(mobjPub.sDBPath, "buy_tbl"))
         Assert.DoesNotContain(IniLines(), Function(l) l.StartsWith("DBBackup_LastDirDone"))
 
