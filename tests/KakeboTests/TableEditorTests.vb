@@ -27,20 +27,10 @@ Public Class TableEditorTests
         Assert.True(modKakei.PrepareDefaultMdbIni(True, mobjPub))
         Dim objDb As New clsDBAccess
         objDb.Connect(mobjPub.sDBPath)
-        Dim objRs As clsDBRecord = TestData.OpenRecords(objDb, "buy_tbl")
         For nNo As Integer = 1 To 3
-            objRs.AddNew()
-            objRs.RowEdit()
-            objRs.Field("buy_no") = nNo
-            objRs.Field("buy_year") = "2024"
-            objRs.Field("buy_month") = 3
-            objRs.Field("buy_naiyouno") = 1
-            objRs.Field("buy_kinaaku") = 100 * nNo
-            objRs.Field("buy_shiyousyano") = 1
-            objRs.RowUpDate()
+            TestData.AddRow(objDb, "buy_tbl", "buy_no", nNo, "buy_year", "2024", "buy_month", 3, "buy_naiyouno", 1,
+                            "buy_kinaaku", 100 * nNo, "buy_shiyousyano", 1)
         Next
-        objRs.BatchUpdate()
-        objRs.CloseRecordSet()
         objDb.DisConnect()
 
         AddHandler mtmrBoxes.Tick, AddressOf AnswerBox
@@ -143,10 +133,10 @@ Public Class TableEditorTests
         Dim objDb As New clsDBAccess
         objDb.Connect(mobjPub.sDBPath)
         Dim objRs As New clsDBRecord(objDb, AddressOf frmDBMaintain.RetObjDiff)
-        objRs.GetRecordSet_free("SELECT name FROM sqlite_master WHERE type = 'table'")
+        objRs.GetRecordSet_free("SELECT type, name FROM sqlite_master")
         Dim arNames As New List(Of String)
         For nRow As Integer = 0 To objRs.RowCount - 1
-            arNames.Add(CStr(objRs.Field("name", nRow)))
+            If CStr(objRs.Field("type", nRow)) = "table" Then arNames.Add(CStr(objRs.Field("name", nRow)))
         Next
         objRs.CloseRecordSet()
         objDb.DisConnect()
@@ -223,21 +213,10 @@ Public Class TableEditorTests
         Assert.Contains(typCols, Function(c) c.sFieldName = "buy_payment" AndAlso c.sJPName = "支払方法" AndAlso c.Visible)
         Dim objDb As New clsDBAccess
         objDb.Connect(mobjPub.sDBPath)
+        TestData.AddRow(objDb, "buy_tbl", "buy_no", 4, "buy_year", "2024", "buy_month", 4, "buy_naiyouno", 1,
+                        "buy_kinaaku", 500, "buy_shiyousyano", 1, "buy_payment", "クレジットカード")
         Dim objRs As clsDBRecord = TestData.OpenRecords(objDb, "buy_tbl")
-        objRs.AddNew()
-        objRs.RowEdit()
-        objRs.Field("buy_no") = 4
-        objRs.Field("buy_year") = "2024"
-        objRs.Field("buy_month") = 4
-        objRs.Field("buy_naiyouno") = 1
-        objRs.Field("buy_kinaaku") = 500
-        objRs.Field("buy_shiyousyano") = 1
-        objRs.Field("buy_payment") = "クレジットカード"
-        objRs.RowUpDate()
-        objRs.BatchUpdate()
-        objRs.CloseRecordSet()
-        objRs.GetRecordSet_free("SELECT buy_payment FROM buy_tbl WHERE buy_no = 4")
-        Assert.Equal("クレジットカード", objRs.Field("buy_payment", 0))
+        Assert.Contains(Enumerable.Range(0, objRs.RowCount), Function(n) objRs.Field("buy_no", n) = 4 AndAlso objRs.Field("buy_payment", n) = "クレジットカード")
         objRs.CloseRecordSet()
         objDb.DisConnect()
     End Sub
