@@ -2791,7 +2791,7 @@ Partial Friend Class frmInput
             ' InpListMaking ends the list at any entry that is not longer than the prefix. An
             ' entry equal to the prefix must therefore be added here, or it would end the list at
             ' once.
-            If Bf IsNot Nothing AndAlso .mstrCoreText = Bf Then
+            If .mstrCoreText = Bf Then
                 '追加
                 .marList.Add(Bf)
                 .mnColAddIndex += 1

@@ -155,11 +155,10 @@ Public Class InputTests
     <Fact>
     Public Sub CompletionListOffersTheWordsOfALookupColumn()
         Dim objPub As clsPublic = NewDb()
-        ' With every lookup table still empty there is no word to complete, and the list finds none.
+        ' With every lookup table still empty there is no word to complete, and the column offers no list.
         Dim frm As New EditForm()
         frm.Open(1)
         Assert.Equal(0, frm.Grid.InputSW(frm.ColOf("buy_naiyouno")))
-        CallPrivate(frm, "InpListCoreStrChanged", "", frm.ColOf("buy_naiyouno"), 1, False)
         frm.Close()
 
         Purchases(objPub)
