@@ -18,11 +18,16 @@ Public Class InputTests
         Return objPub
     End Function
 
-    Private Shared Function Sql(ByVal objPub As clsPublic, ByVal strSql As String) As String
+    ' The rows a query gives, its values handed as parameters.
+    Private Shared Function Sql(ByVal objPub As clsPublic, ByVal strSql As String, ByVal ParamArray args() As Object) As String
         Dim lst As New List(Of String)
         Using cn As New System.Data.Odbc.OdbcConnection("driver={Microsoft Access Driver (*.mdb)};dbq=" & objPub.sDBPath)
             cn.Open()
-            Using rd As System.Data.Odbc.OdbcDataReader = New System.Data.Odbc.OdbcCommand(strSql, cn).ExecuteReader()
+            Dim cmd As New System.Data.Odbc.OdbcCommand(strSql, cn)
+            For Each arg As Object In args
+                cmd.Parameters.AddWithValue("", arg)
+            Next
+            Using rd As System.Data.Odbc.OdbcDataReader = cmd.ExecuteReader()
                 While rd.Read()
                     Dim cells As New List(Of String)
                     For i As Integer = 0 To rd.FieldCount - 1
@@ -93,7 +98,7 @@ Public Class InputTests
 
         Assert.Equal("1|320 2|1500 3|200", Sql(objPub, "SELECT buy_no, buy_kinaaku FROM buy_tbl ORDER BY buy_no"))
         Assert.Equal("日用品|食費", Sql(objPub, "SELECT bunr_namae FROM bunr_tbl ORDER BY bunr_namae").Replace(" ", "|"))
-        Assert.Equal("食費|パン", Sql(objPub, "SELECT bunr_namae, shina_name FROM (buy_tbl LEFT JOIN bunr_tbl ON buy_bunruino = bunr_no) LEFT JOIN shina_tbl ON buy_naiyouno = shina_no WHERE buy_no = 1"))
+        Assert.Equal("食費|パン", Sql(objPub, "SELECT bunr_namae, shina_name FROM (buy_tbl LEFT JOIN bunr_tbl ON buy_bunruino = bunr_no) LEFT JOIN shina_tbl ON buy_naiyouno = shina_no WHERE buy_no = ?", 1))
 
         ' Add mode numbers after the table's highest key and refuses a key the table holds.
         Dim frm As New AddForm()
@@ -104,7 +109,7 @@ Public Class InputTests
         frm.Grid.PasteClip_CellSet(0, frm.ColOf("buy_no"), "")
         frm.tsbtnSave.PerformClick()
         frm.Close()
-        Assert.Equal("4|100", Sql(objPub, "SELECT buy_no, buy_kinaaku FROM buy_tbl WHERE buy_no > 3"))
+        Assert.Equal("4|100", Sql(objPub, "SELECT buy_no, buy_kinaaku FROM buy_tbl WHERE buy_no > ?", 3))
     End Sub
 
     <Fact>
