@@ -83,6 +83,7 @@ Friend Class frmRngSel
     Public Sub SetSqlStr(ByVal strRangeStr As String)
 
         mRangeStr = strRangeStr
+        RchCond.Text = mRangeStr
 
 
     End Sub

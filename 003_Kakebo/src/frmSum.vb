@@ -251,6 +251,7 @@ Friend Class frmSum
 
         '  What
         txtRng.Text = strJpSql
+        mRangeStr = strJpSql
 
         ' SQL文の再生成
         MakeAndSetSQL()

@@ -155,6 +155,11 @@ Public Class SumTests
         frmRng.SetJpSql("年 = 2026 AND 購入金額 >= 300 AND 分類 = '日用品'")
         Assert.Contains("buy_tbl.buy_bunruino = 2", frm.txtCond.Text)
         Assert.Equal(New String() {"500:日用品"}, Rows(frm))
+
+        ' Reopened, the range window shows the condition and keeps it.
+        frm.CmdRangeCng.PerformClick()
+        Assert.Equal("年 = 2026 AND 購入金額 >= 300 AND 分類 = '日用品'", frmRng.RchCond.Text)
+        Assert.Equal(New String() {"500:日用品"}, Rows(frm))
     End Sub
 
     <Fact>
