@@ -741,7 +741,7 @@ SaveList_ERR_Renamed:
 	''' follows an Enter or Esc does not save a second time.
 	''' </summary>
 	Private Sub LostFocus_txtRngCng(Optional ByVal blnUpdate As Boolean = False)
-		If VB6.PixelsToTwipsY(txtRngCng.Top) = -1000 Then Exit Sub
+		If VB6.PixelsToTwipsY(txtRngCng.Top) <= -1000 Then Exit Sub
 		
 		blnLostFocusing = True
 		

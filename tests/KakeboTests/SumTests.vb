@@ -254,6 +254,10 @@ Public Class SumTests
 
         frmExa.lstRng.SelectedIndex = 2
         Raise(frmExa.lstRng, "OnDoubleClick", EventArgs.Empty)
+        frmExa.txtRngCng.Text = "捨てる名前"
+        Raise(frmExa.txtRngCng, "OnKeyPress", New KeyPressEventArgs(ChrW(27)))
+        Assert.DoesNotContain("捨てる名前", IniText())
+        Raise(frmExa.lstRng, "OnDoubleClick", EventArgs.Empty)
         frmExa.txtRngCng.Text = "月別の分類"
         Raise(frmExa.txtRngCng, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
         frmExa.lstRng.SelectedIndex = 0
