@@ -168,8 +168,7 @@ Friend Class frmSQLExcec
         Dim ret As Boolean = False
 
         Try
-            mobjDB.Connect(txtpath.Text)
-            ret = True
+            ret = mobjDB.Connect(txtpath.Text)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try

@@ -214,6 +214,13 @@ Public Class MaintenanceTests
             Click(frm, "cmdCreateMdb_Click")
             Assert.Equal({"mdb ファイルを新規作成しました。" & vbCrLf & strNew}, ans.Messages)
         End Using
+        ' A missing file leaves the window unconnected.
+        frm.txtpath.Text = Path.Combine(mobjPub.sAppPath, "none.mdb")
+        Using ans As New Answers(DialogResult.OK)
+            Click(frm, "cmdConnect_Click")
+            Assert.Equal({"dbファイルが見つからない！"}, ans.Messages)
+        End Using
+        Assert.False(frm.cmdSQLExec.Enabled)
         frm.txtpath.Text = strNew
         Click(frm, "cmdConnect_Click")
         Assert.True(frm.cmdSQLExec.Enabled)
