@@ -2147,6 +2147,10 @@ Partial Friend Class frmInput
         tsbtnSeekUp.Image = My.Resources.IMG_SEEKUP
         tsbtnSeekDown.Image = My.Resources.IMG_SEEKDOWN
 
+        ' Mono lays out a ToolStripTextBox at its preferred width, which is 0, so the boxes get the
+        ' designer's widths as minimum widths, before the row box's text (else Mono misplaces it).
+        tsTxtSearch.TextBox.MinimumSize = New Size(150, 0)
+        tstxtRowAddNum.TextBox.MinimumSize = New Size(50, 0)
         tstxtRowAddNum.Text = "10"
 
         tsbtnEditUndo.Image = My.Resources.IMG_UNDO

@@ -194,6 +194,7 @@ Public Class InputTests
         frm.Grid.Row = 0
         frm.Grid.Col = 0
         frm.tsTxtSearch.Text = "太郎"
+        Assert.Equal(150, frm.tsTxtSearch.TextBox.Width)
         Assert.True(frm.mnuEditSearchDown.Enabled)
         frm.mnuEditSearchDown.PerformClick()
         frm.mnuEditSearchDown.PerformClick()
