@@ -149,19 +149,12 @@ static void add_line(struct ini *ini, int at, const char *text, size_t len)
     ini->n++;
 }
 
-static void remove_lines(struct ini *ini, int from, int to)
+static void free_ini(struct ini *ini)
 {
     int i;
 
-    for (i = from; i < to; i++)
+    for (i = 0; i < ini->n; i++)
         free(ini->line[i]);
-    memmove(ini->line + from, ini->line + to, (ini->n - to) * sizeof(char *));
-    ini->n -= to - from;
-}
-
-static void free_ini(struct ini *ini)
-{
-    remove_lines(ini, 0, ini->n);
     free(ini->line);
 }
 
@@ -301,23 +294,17 @@ static void clear_rest(char *buf, size_t used, size_t size)
     memset(buf + used, 0, size - used);
 }
 
-/* Puts names (each NUL-terminated) into buf, ending with a second NUL. */
-static unsigned list_names(const struct ini *ini, int sec, char *buf, size_t size)
+/* Puts the section names (each NUL-terminated) into buf, ending with a second NUL. */
+static unsigned list_sections(const struct ini *ini, char *buf, size_t size)
 {
     size_t pos = 0;
-    int i, end = sec < 0 ? ini->n : section_end(ini, sec);
+    int i;
 
-    if (size < 2) {
-        clear_rest(buf, 0, size);
-        return 0;
-    }
-    for (i = sec + 1; i < end; i++) {
-        const char *name, *value;
+    for (i = 0; i < ini->n; i++) {
+        const char *name;
         size_t len, n;
-        int found = sec < 0 ? section_of(ini->line[i], &name, &len)
-                            : key_of(ini->line[i], &name, &len, &value);
 
-        if (!found)
+        if (!section_of(ini->line[i], &name, &len))
             continue;
         if (pos + 2 > size) {   /* no room left even for an empty name */
             clear_rest(buf, pos, size);
@@ -342,31 +329,20 @@ unsigned GetPrivateProfileStringA(const char *app, const char *key, const char *
 {
     struct ini ini;
     char *path;
-    const char *value = def ? def : "";
+    const char *value = def;
     size_t len, n;
     int sec, k;
 
-    if (buf == NULL || size == 0)
-        return 0;
-    path = unix_path(file ? file : "win.ini");
+    path = unix_path(file);
     load(path, &ini);
     free(path);
 
     if (app == NULL) {
-        n = list_names(&ini, -1, buf, size);
+        n = list_sections(&ini, buf, size);
         free_ini(&ini);
         return n;
     }
     sec = find_section(&ini, app);
-    if (key == NULL) {
-        n = 0;
-        if (sec >= 0)
-            n = list_names(&ini, sec, buf, size);
-        else
-            clear_rest(buf, 0, size);   /* no such section: an empty list */
-        free_ini(&ini);
-        return n;
-    }
     len = strlen(value);
     if (sec >= 0 && (k = find_key(&ini, sec, key)) >= 0) {
         const char *name;
@@ -375,7 +351,7 @@ unsigned GetPrivateProfileStringA(const char *app, const char *key, const char *
         key_of(ini.line[k], &name, &klen, &value);
         value = skip_blank(value);
         len = trimmed_len(value, strlen(value));
-        if (len >= 2 && (value[0] == '"' || value[0] == '\'') && value[len - 1] == value[0]) {
+        if (len >= 2 && value[0] == '"' && value[len - 1] == '"') {
             value++;
             len -= 2;
         }
@@ -394,55 +370,39 @@ int WritePrivateProfileStringA(const char *app, const char *key, const char *val
 {
     struct ini ini;
     char *path, *line;
-    int sec, k, ok = 1, changed = 1;
+    const char *name, *old;
+    size_t len;
+    int sec, k, ok;
 
-    if (app == NULL)
-        return key == NULL && value == NULL;
-    path = unix_path(file ? file : "win.ini");
+    path = unix_path(file);
     load(path, &ini);
     sec = find_section(&ini, app);
 
-    if (key == NULL) {                  /* delete the section */
-        if (sec >= 0)
-            remove_lines(&ini, sec, section_end(&ini, sec));
-        else
-            changed = 0;
-    } else if (value == NULL) {         /* delete the key */
-        if (sec >= 0 && (k = find_key(&ini, sec, key)) >= 0)
-            remove_lines(&ini, k, k + 1);
-        else
-            changed = 0;
-    } else {
-        const char *name, *old;
-        size_t len;
-
-        if (sec < 0) {
-            sec = ini.n;
-            line = malloc(strlen(app) + 3);
-            sprintf(line, "[%s]", app);
-            add_line(&ini, sec, line, strlen(line));
-            free(line);
-        }
-        k = find_key(&ini, sec, key);
-        if (k >= 0) {                   /* keep the key as written, new value */
-            key_of(ini.line[k], &name, &len, &old);
-        } else {                        /* after the section's last entry */
-            name = key;
-            len = strlen(key);
-            k = section_end(&ini, sec);
-            while (k > sec + 1 && *skip_blank(ini.line[k - 1]) == '\0')
-                k--;
-            add_line(&ini, k, "", 0);
-        }
-        line = malloc(len + strlen(value) + 2);
-        memcpy(line, name, len);
-        line[len] = '=';
-        strcpy(line + len + 1, value);
-        free(ini.line[k]);
-        ini.line[k] = line;
+    if (sec < 0) {
+        sec = ini.n;
+        line = malloc(strlen(app) + 3);
+        sprintf(line, "[%s]", app);
+        add_line(&ini, sec, line, strlen(line));
+        free(line);
     }
-    if (changed)
-        ok = save(path, &ini);
+    k = find_key(&ini, sec, key);
+    if (k >= 0) {                       /* keep the key as written, new value */
+        key_of(ini.line[k], &name, &len, &old);
+    } else {                            /* after the section's last entry */
+        name = key;
+        len = strlen(key);
+        k = section_end(&ini, sec);
+        while (k > sec + 1 && *skip_blank(ini.line[k - 1]) == '\0')
+            k--;
+        add_line(&ini, k, "", 0);
+    }
+    line = malloc(len + strlen(value) + 2);
+    memcpy(line, name, len);
+    line[len] = '=';
+    strcpy(line + len + 1, value);
+    free(ini.line[k]);
+    ini.line[k] = line;
+    ok = save(path, &ini);
     free_ini(&ini);
     free(path);
     return ok;
