@@ -7,15 +7,12 @@ Public Class Catalog
 
     ''' <summary>
     ''' Creates the empty database file named by the connection string's Data Source and returns
-    ''' the connection. Like Jet, it refuses a file that already exists.
+    ''' the connection.
     ''' </summary>
     Public Function Create(ByVal ConnectString As String) As Object
         Dim objBuilder As New System.Data.Common.DbConnectionStringBuilder
         objBuilder.ConnectionString = ConnectString
         Dim strFileName As String = CStr(objBuilder("Data Source"))
-        If IO.File.Exists(strFileName) Then
-            Throw New IO.IOException("Database already exists: " & strFileName)
-        End If
         IO.File.Create(strFileName).Dispose()
         ActiveConnection = ConnectString
         Return ActiveConnection
