@@ -8,16 +8,15 @@
  * over Debian's SQLite ODBC driver (libsqlite3odbc.so): it is linked
  * against it, so the driver manager finds every ODBC call not defined here
  * in that library.  What is done here:
- *  - SQLDriverConnect(W): DBQ=<file> (backslashes allowed) becomes the
+ *  - SQLDriverConnectW: dbq=<file> (backslashes allowed) becomes the
  *    SQLite driver's Database=<file>.  A zero-byte file is an empty
  *    database.
- *  - SQLExecDirect(W), SQLPrepare(W): the Jet SQL that SQLite lacks is
- *    carried out as Jet would:
- *      ALTER TABLE t ALTER [COLUMN] <definition>, and
- *      ALTER TABLE t ADD [COLUMN] <definition> with Not Null, UNIQUE or
- *      PRIMARY KEY, by rebuilding the table (new table with the new
- *      definition, rows copied, old one dropped, new one renamed, its
- *      indexes made again), all or nothing;
+ *  - SQLExecDirectW: the Jet SQL that SQLite lacks, in the forms the
+ *    program writes, is carried out as Jet would:
+ *      ALTER TABLE [t] ALTER COLUMN <definition>, and
+ *      ALTER TABLE [t] ADD COLUMN <definition> with Not Null or UNIQUE,
+ *      by rebuilding the table (new table with the new definition, rows
+ *      copied, old one dropped, new one renamed), all or nothing;
  *      the Jet type word LONG (Long Integer) is stored as INTEGER in
  *      column definitions, so numbers come back as numbers.
  *    Everything else goes to SQLite unchanged.
@@ -320,80 +319,24 @@ SQLRETURN SQL_API SQLFreeStmt(SQLHSTMT stmt, SQLUSMALLINT option)
 
 /* ---- connecting ---- */
 
-/* "dbq=C:\x\a.mdb" becomes "Database=C:/x/a.mdb"; other pairs stay. */
+/* "dbq=C:\x\a.mdb" becomes "Database=C:/x/a.mdb"; the rest stays. */
 static char *connect_string(const char *in)
 {
     struct str b = { 0 };
-    const char *p = in;
+    const char *p;
 
     put(&b, "", 0);
-    while (*p) {
-        const char *key, *eq, *val, *end;
-        size_t klen;
-
-        while (*p == ';' || *p == ' ')
-            p++;
-        if (*p == '\0')
-            break;
-        key = p;
-        eq = strchr(p, '=');
-        if (eq == NULL) {
-            puts_(&b, p);
-            break;
-        }
-        val = eq + 1;
-        end = *val == '{' ? strchr(val, '}') : NULL;
-        end = strchr(end ? end : val, ';');
-        if (end == NULL)
-            end = val + strlen(val);
-        for (klen = eq - key; klen > 0 && key[klen - 1] == ' '; klen--)
-            ;
-        if (b.len > 0)
-            puts_(&b, ";");
-        if (same(key, klen, "dbq")) {
-            const char *v = val, *ve = end;
-
-            if (*v == '{' && ve > v + 1 && ve[-1] == '}') {
-                v++;
-                ve--;
-            }
+    for (p = in; *p; p++) {
+        if ((p == in || p[-1] == ';') && same(p, 4, "dbq=")) {
             puts_(&b, "Database=");
-            for (; v < ve; v++)
-                put(&b, *v == '\\' ? "/" : v, 1);
-        } else {
-            put(&b, key, end - key);
+            for (p += 4; *p && *p != ';'; p++)
+                put(&b, *p == '\\' ? "/" : p, 1);
+            if (*p == '\0')
+                break;
         }
-        p = end;
+        put(&b, p, 1);
     }
     return b.s;
-}
-
-/* in is UTF-8 and NUL-terminated. */
-static SQLRETURN driver_connect(SQLHDBC dbc, SQLHWND hwnd, const char *in, SQLCHAR *out,
-                                SQLSMALLINT outmax, SQLSMALLINT *outlen, SQLUSMALLINT completion)
-{
-    char *conn = connect_string(in);
-    SQLRETURN rc;
-    REAL(SQLDriverConnect, (SQLHDBC, SQLHWND, SQLCHAR *, SQLSMALLINT, SQLCHAR *,
-                            SQLSMALLINT, SQLSMALLINT *, SQLUSMALLINT));
-
-    rc = real_SQLDriverConnect(dbc, hwnd, (SQLCHAR *)conn, SQL_NTS, out, outmax, outlen,
-                               completion);
-    free(conn);
-    return rc;
-}
-
-SQLRETURN SQL_API SQLDriverConnect(SQLHDBC dbc, SQLHWND hwnd, SQLCHAR *in, SQLSMALLINT inlen,
-                                   SQLCHAR *out, SQLSMALLINT outmax, SQLSMALLINT *outlen,
-                                   SQLUSMALLINT completion)
-{
-    struct str b = { 0 };
-    SQLRETURN rc;
-
-    put(&b, (const char *)in, inlen == SQL_NTS ? strlen((const char *)in) : (size_t)inlen);
-    rc = driver_connect(dbc, hwnd, b.s, out, outmax, outlen, completion);
-    free(b.s);
-    return rc;
 }
 
 /* ---- reading Jet SQL ---- */
@@ -412,36 +355,17 @@ static int word_char(int c)
 /* Reads the token at s (before end); t->n is 0 at the end. */
 static const char *next_tok(const char *s, const char *end, struct tok *t)
 {
-    for (;;) {
-        while (s < end && (*s == ' ' || *s == '\t' || *s == '\r' || *s == '\n'))
-            s++;
-        if (s + 1 < end && s[0] == '-' && s[1] == '-') {
-            while (s < end && *s != '\n')
-                s++;
-        } else if (s + 1 < end && s[0] == '/' && s[1] == '*') {
-            for (s += 2; s + 1 < end && !(s[0] == '*' && s[1] == '/'); s++)
-                ;
-            s = s + 2 < end ? s + 2 : end;
-        } else {
-            break;
-        }
-    }
+    while (s < end && (*s == ' ' || *s == '\t' || *s == '\r' || *s == '\n'))
+        s++;
     t->p = s;
     if (s >= end) {
         t->n = 0;
         return s;
     }
-    if (*s == '\'' || *s == '"' || *s == '`' || *s == '[') {
-        char close = *s == '[' ? ']' : *s;
+    if (*s == '"' || *s == '[') {              /* a quoted name */
+        const char *e = memchr(s + 1, *s == '[' ? ']' : '"', end - s - 1);
 
-        for (s++; s < end; s++)
-            if (*s == close) {
-                if (close != ']' && s + 1 < end && s[1] == close)
-                    s++;
-                else
-                    break;
-            }
-        s = s < end ? s + 1 : end;
+        s = e ? e + 1 : end;
     } else if (word_char((unsigned char)*s)) {
         while (s < end && word_char((unsigned char)*s))
             s++;
@@ -461,27 +385,10 @@ static int is(const struct tok *t, const char *word)
 static char *unquote(const struct tok *t)
 {
     struct str b = { 0 };
-    const char *p = t->p, *e = t->p + t->n;
+    int quoted = t->n >= 2 && (*t->p == '"' || *t->p == '[');
 
-    put(&b, "", 0);
-    if (t->n >= 2 && (*p == '"' || *p == '`' || *p == '[' || *p == '\'')) {
-        char close = *p == '[' ? ']' : *p;
-
-        for (p++, e--; p < e; p++) {
-            put(&b, p, 1);
-            if (*p == close && p + 1 < e && p[1] == close)
-                p++;
-        }
-    } else {
-        put(&b, p, t->n);
-    }
+    put(&b, t->p + quoted, t->n - 2 * quoted);
     return b.s;
-}
-
-static int is_constraint(const struct tok *t)
-{
-    return is(t, "constraint") || is(t, "primary") || is(t, "unique") || is(t, "check")
-        || is(t, "foreign");
 }
 
 /* Copies the column definition s..end, with the type word LONG as INTEGER. */
@@ -491,7 +398,7 @@ static void put_def(struct str *b, const char *s, const char *end)
     const char *p = next_tok(s, end, &name);
 
     next_tok(p, end, &type);
-    if (name.n > 0 && !is_constraint(&name) && is(&type, "long")) {
+    if (name.n > 0 && is(&type, "long")) {
         put(b, s, type.p - s);
         puts_(b, "integer");
         put(b, type.p + type.n, end - (type.p + type.n));
@@ -580,25 +487,13 @@ static void put_quoted(struct str *b, const char *s, const char *quote)
     puts_(b, quote);
 }
 
-/* The value a NOT NULL column gets where it had none: 0, or '' for text. */
+/* The value a NOT NULL column gets where it had none: 0 for a number, else ''. */
 static const char *empty_value(const char *def, const char *end)
 {
     struct tok name, type;
-    char *w;
-    const char *v = "''";
 
     next_tok(next_tok(def, end, &name), end, &type);
-    if (type.n == 0 || !word_char((unsigned char)*type.p) || is(&type, "not")
-        || is(&type, "null") || is_constraint(&type) || is(&type, "default"))
-        return v;
-    w = unquote(&type);
-    for (char *c = w; *c; c++)
-        *c = lower((unsigned char)*c);
-    if (strstr(w, "int") || strstr(w, "real") || strstr(w, "floa") || strstr(w, "doub")
-        || !(strstr(w, "char") || strstr(w, "clob") || strstr(w, "text") || strstr(w, "blob")))
-        v = "0";
-    free(w);
-    return v;
+    return is(&type, "integer") ? "0" : "''";
 }
 
 /*
@@ -610,11 +505,10 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
 {
     const char *def_end = def + strlen(def);
     struct str q = { 0 }, create = { 0 }, cols = { 0 }, vals = { 0 };
-    struct tok newname, t;
+    struct tok newname;
     struct items it;
     char *name = NULL, *sql = NULL, *col;
-    char *extra[64];
-    int i, nextra = 0, found = -1, last = -1;
+    int i, found = -1;
     SQLHDBC dbc = dbc_of(stmt);
     SQLHSTMT h = NULL;
     SQLRETURN rc = SQL_ERROR;
@@ -627,7 +521,7 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
     if (dbc == NULL || !SQL_SUCCEEDED(real_SQLAllocHandle(SQL_HANDLE_STMT, dbc, &h)))
         goto done;
 
-    /* the table as SQLite keeps it, and its indexes and triggers */
+    /* the table as SQLite keeps it, and its column list */
     {
         char *tname = unquote(table);
 
@@ -640,62 +534,32 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
         name = get_text(h, 1);
         sql = get_text(h, 2);
     }
-    if (name == NULL || sql == NULL) {          /* let SQLite say "no such table" */
+    close_cursor(h);
+    if (sql != NULL) {
+        const char *p = strchr(sql, '(');
+
+        if (p == NULL || !split_items(p, sql + strlen(sql), &it))
+            goto done;
+        for (i = 0; i < it.n && !add; i++) {
+            struct tok c;
+            char *cname;
+
+            next_tok(it.start[i], it.end[i], &c);
+            cname = unquote(&c);
+            if (same(cname, strlen(cname), col))
+                found = i;
+            free(cname);
+        }
+    }
+    if (name == NULL || sql == NULL || (!add && found < 0)) {
+        /* let SQLite name what is missing */
         q.len = 0;
-        puts_(&q, "SELECT 1 FROM ");
+        puts_(&q, "SELECT ");
+        put(&q, newname.p, newname.n);
+        puts_(&q, " FROM ");
         put(&q, table->p, table->n);
         rc = exec_sql(stmt, q.s);
         if (SQL_SUCCEEDED(rc))
-            rc = SQL_ERROR;
-        goto done;
-    }
-    q.len = 0;
-    puts_(&q, "SELECT sql FROM sqlite_master WHERE type IN ('index', 'trigger') "
-          "AND sql IS NOT NULL AND tbl_name = ");
-    put_quoted(&q, name, "'");
-    if (SQL_SUCCEEDED(exec_sql(h, q.s)))
-        while (nextra < 64 && SQL_SUCCEEDED(real_SQLFetch(h)))
-            extra[nextra++] = get_text(h, 1);
-    close_cursor(h);
-
-    /* its column list */
-    {
-        const char *p = sql, *end = sql + strlen(sql);
-
-        do
-            p = next_tok(p, end, &t);
-        while (t.n > 0 && !(t.n == 1 && *t.p == '('));
-        if (t.n == 0 || !split_items(t.p, end, &it))
-            goto done;
-    }
-    for (i = 0; i < it.n; i++) {
-        struct tok c;
-        char *cname;
-
-        next_tok(it.start[i], it.end[i], &c);
-        if (c.n == 0 || is_constraint(&c))
-            continue;
-        last = i;
-        cname = unquote(&c);
-        if (same(cname, strlen(cname), col))
-            found = i;
-        free(cname);
-    }
-    if (add ? found >= 0 : found < 0) {         /* let SQLite name the problem */
-        q.len = 0;
-        if (add) {
-            puts_(&q, "ALTER TABLE ");
-            put_quoted(&q, name, "\"");
-            puts_(&q, " ADD COLUMN ");
-            puts_(&q, def);
-        } else {
-            puts_(&q, "SELECT ");
-            put(&q, newname.p, newname.n);
-            puts_(&q, " FROM ");
-            put_quoted(&q, name, "\"");
-        }
-        rc = exec_sql(stmt, q.s);
-        if (SQL_SUCCEEDED(rc) && !add)
             rc = SQL_ERROR;
         goto done;
     }
@@ -706,25 +570,21 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
         struct tok c;
 
         next_tok(it.start[i], it.end[i], &c);
-        if (i > 0)
+        if (i > 0) {
             puts_(&create, ",");
-        if (i == found) {
+            puts_(&cols, ", ");
+            puts_(&vals, ", ");
+        }
+        put(&cols, c.p, c.n);
+        if (i == found) {                       /* the altered column keeps its key */
             put(&create, " ", 1);
             puts_(&create, def);
-            if (has_words(it.start[i], it.end[i], "primary", NULL)
-                && !has_words(def, def_end, "primary", NULL))
+            if (has_words(it.start[i], it.end[i], "primary", NULL))
                 puts_(&create, " PRIMARY KEY");
             put(&create, " ", 1);
         } else {
             put(&create, it.start[i], it.end[i] - it.start[i]);
         }
-        if (is_constraint(&c))
-            continue;
-        if (cols.len > 0) {
-            puts_(&cols, ", ");
-            puts_(&vals, ", ");
-        }
-        put(&cols, c.p, c.n);
         if (i == found && has_words(def, def_end, "not", "null")) {
             puts_(&vals, "COALESCE(");
             put(&vals, c.p, c.n);
@@ -734,19 +594,18 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
         } else {
             put(&vals, c.p, c.n);
         }
-        if (add && i == last) {                 /* the new column after the last one */
-            puts_(&create, ", ");
-            puts_(&create, def);
-            if (has_words(def, def_end, "not", "null")) {
-                puts_(&cols, ", ");
-                put(&cols, newname.p, newname.n);
-                puts_(&vals, ", ");
-                puts_(&vals, empty_value(def, def_end));
-            }
+    }
+    if (add) {                                  /* the new column after the last one */
+        puts_(&create, ", ");
+        puts_(&create, def);
+        if (has_words(def, def_end, "not", "null")) {
+            puts_(&cols, ", ");
+            put(&cols, newname.p, newname.n);
+            puts_(&vals, ", ");
+            puts_(&vals, empty_value(def, def_end));
         }
     }
     puts_(&create, ")");
-    puts_(&create, it.close + 1);
 
     /* run it */
     if (!SQL_SUCCEEDED(exec_sql(h, "SAVEPOINT jet_rebuild")))
@@ -774,8 +633,6 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
         put_quoted(&q, name, "\"");
         rc = exec_sql(stmt, q.s);
     }
-    for (i = 0; i < nextra && SQL_SUCCEEDED(rc); i++)
-        rc = exec_sql(stmt, extra[i]);
     if (!SQL_SUCCEEDED(rc))
         exec_sql(h, "ROLLBACK TO jet_rebuild");
     exec_sql(h, "RELEASE jet_rebuild");
@@ -783,8 +640,6 @@ static SQLRETURN rebuild(SQLHSTMT stmt, const struct tok *table, int add, const 
 done:
     if (h)
         real_SQLFreeHandle(SQL_HANDLE_STMT, h);
-    for (i = 0; i < nextra; i++)
-        free(extra[i]);
     free(q.s);
     free(create.s);
     free(cols.s);
@@ -807,14 +662,12 @@ static int jet_sql(const char *sql, struct str *out, struct tok *table, int *add
     struct tok t;
 
     p = next_tok(sql, end, &t);
-    if (is(&t, "create")) {
+    if (is(&t, "create")) {                     /* CREATE TABLE t ( ... ) */
         struct items it;
         int i;
 
-        do
-            p = next_tok(p, end, &t);
-        while (t.n > 0 && !(t.n == 1 && *t.p == '(') && !is(&t, "as") && !is(&t, "index")
-               && !is(&t, "view") && !is(&t, "trigger"));
+        p = next_tok(next_tok(p, end, &t), end, &t);   /* TABLE t */
+        p = next_tok(p, end, &t);
         if (t.n != 1 || *t.p != '(' || !split_items(t.p, end, &it))
             return AS_IS;
         put(out, sql, t.p + 1 - sql);
@@ -826,51 +679,31 @@ static int jet_sql(const char *sql, struct str *out, struct tok *table, int *add
         puts_(out, it.close);
         return REWRITTEN;
     }
-    if (!is(&t, "alter"))
+    if (!is(&t, "alter"))                       /* ALTER TABLE [t] ADD|ALTER COLUMN ... */
         return AS_IS;
     p = next_tok(p, end, &t);
     if (!is(&t, "table"))
         return AS_IS;
     p = next_tok(p, end, table);
     p = next_tok(p, end, &t);
-    if (t.n == 1 && *t.p == '.') {              /* schema.table */
-        p = next_tok(p, end, table);
-        p = next_tok(p, end, &t);
-    }
     if (!is(&t, "add") && !is(&t, "alter"))
         return AS_IS;
     *add = is(&t, "add");
-    {
-        const char *q = p;
-
-        q = next_tok(q, end, &t);
-        if (is(&t, "column"))
-            p = q;
-        else if (is(&t, "constraint") || (*add && is_constraint(&t)))
-            return AS_IS;
-    }
-    while (end > p && (end[-1] == ';' || end[-1] == ' ' || end[-1] == '\t'
-                       || end[-1] == '\r' || end[-1] == '\n'))
-        end--;
-    while (p < end && (*p == ' ' || *p == '\t' || *p == '\r' || *p == '\n'))
-        p++;
-    if (*add && !has_words(p, end, "not", "null") && !has_words(p, end, "unique", NULL)
-        && !has_words(p, end, "primary", NULL)) {
-        struct str def = { 0 };
-
-        put_def(&def, p, end);
+    p = next_tok(p, end, &t);
+    if (!is(&t, "column"))
+        return AS_IS;
+    if (*add && !has_words(p, end, "not", "null") && !has_words(p, end, "unique", NULL)) {
         put(out, sql, p - sql);
-        puts_(out, def.s);
-        puts_(out, end);
-        free(def.s);
+        put_def(out, p, end);
         return REWRITTEN;
     }
     put_def(out, p, end);                       /* out holds the definition */
     return REBUILD;
 }
 
-static SQLRETURN exec_jet(SQLHSTMT stmt, const char *sql)
+SQLRETURN SQL_API SQLExecDirectW(SQLHSTMT stmt, SQLWCHAR *text, SQLINTEGER len)
 {
+    char *sql = from_w(text, len);
     struct str out = { 0 };
     struct tok table;
     int add = 0;
@@ -888,69 +721,22 @@ static SQLRETURN exec_jet(SQLHSTMT stmt, const char *sql)
         rc = exec_sql(stmt, sql);
     }
     free(out.s);
+    free(sql);
     return rc;
 }
 
-static SQLRETURN prepare_jet(SQLHSTMT stmt, const char *sql)
+/* The program prepares only the SELECTs of its record sets: they go as they are. */
+SQLRETURN SQL_API SQLPrepareW(SQLHSTMT stmt, SQLWCHAR *text, SQLINTEGER len)
 {
-    struct str out = { 0 };
-    struct tok table;
-    int add = 0;
+    char *sql = from_w(text, len);
     SQLRETURN rc;
     REAL(SQLPrepare, (SQLHSTMT, SQLCHAR *, SQLINTEGER));
 
     forget_diag(stmt);
-    if (jet_sql(sql, &out, &table, &add) == REWRITTEN)
-        sql = out.s;
     rc = real_SQLPrepare(stmt, (SQLCHAR *)sql, SQL_NTS);
-    free(out.s);
-    return rc;
-}
-
-static char *copy_text(SQLCHAR *text, SQLINTEGER len)
-{
-    struct str b = { 0 };
-
-    put(&b, (const char *)text, len == SQL_NTS ? strlen((const char *)text) : (size_t)len);
-    return b.s;
-}
-
-SQLRETURN SQL_API SQLExecDirect(SQLHSTMT stmt, SQLCHAR *text, SQLINTEGER len)
-{
-    char *sql = copy_text(text, len);
-    SQLRETURN rc = exec_jet(stmt, sql);
-
     free(sql);
     return rc;
 }
-
-SQLRETURN SQL_API SQLExecDirectW(SQLHSTMT stmt, SQLWCHAR *text, SQLINTEGER len)
-{
-    char *sql = from_w(text, len);
-    SQLRETURN rc = exec_jet(stmt, sql);
-
-    free(sql);
-    return rc;
-}
-
-SQLRETURN SQL_API SQLPrepare(SQLHSTMT stmt, SQLCHAR *text, SQLINTEGER len)
-{
-    char *sql = copy_text(text, len);
-    SQLRETURN rc = prepare_jet(stmt, sql);
-
-    free(sql);
-    return rc;
-}
-
-SQLRETURN SQL_API SQLPrepareW(SQLHSTMT stmt, SQLWCHAR *text, SQLINTEGER len)
-{
-    char *sql = from_w(text, len);
-    SQLRETURN rc = prepare_jet(stmt, sql);
-
-    free(sql);
-    return rc;
-}
-
 
 /*
  * ---- the other W calls ----
@@ -994,46 +780,35 @@ static int listed(int value, const int *list)
     return 0;
 }
 
+/* The text fields, infos and diagnostics that System.Data.Odbc and the driver manager ask for. */
 static const int text_fields[] = {
-    SQL_COLUMN_NAME, SQL_DESC_NAME, SQL_DESC_LABEL, SQL_DESC_BASE_COLUMN_NAME,
-    SQL_DESC_BASE_TABLE_NAME, SQL_DESC_TABLE_NAME, SQL_DESC_SCHEMA_NAME,
-    SQL_DESC_CATALOG_NAME, SQL_DESC_TYPE_NAME, SQL_DESC_LOCAL_TYPE_NAME,
-    SQL_DESC_LITERAL_PREFIX, SQL_DESC_LITERAL_SUFFIX, 0
+    SQL_DESC_NAME, SQL_DESC_BASE_COLUMN_NAME, SQL_DESC_BASE_TABLE_NAME, SQL_DESC_SCHEMA_NAME,
+    SQL_DESC_CATALOG_NAME, 0
 };
 static const int text_infos[] = {
-    SQL_ACCESSIBLE_PROCEDURES, SQL_ACCESSIBLE_TABLES, SQL_CATALOG_NAME,
-    SQL_CATALOG_NAME_SEPARATOR, SQL_CATALOG_TERM, SQL_COLLATION_SEQ, SQL_COLUMN_ALIAS,
-    SQL_DATA_SOURCE_NAME, SQL_DATA_SOURCE_READ_ONLY, SQL_DATABASE_NAME, SQL_DBMS_NAME,
-    SQL_DBMS_VER, SQL_DESCRIBE_PARAMETER, SQL_DM_VER, SQL_DRIVER_NAME, SQL_DRIVER_ODBC_VER,
-    SQL_DRIVER_VER, SQL_EXPRESSIONS_IN_ORDERBY, SQL_IDENTIFIER_QUOTE_CHAR, SQL_INTEGRITY,
-    SQL_KEYWORDS, SQL_LIKE_ESCAPE_CLAUSE, SQL_MAX_ROW_SIZE_INCLUDES_LONG, SQL_MULT_RESULT_SETS,
-    SQL_MULTIPLE_ACTIVE_TXN, SQL_NEED_LONG_DATA_LEN, SQL_ODBC_VER,
-    SQL_ORDER_BY_COLUMNS_IN_SELECT, SQL_OUTER_JOINS, SQL_PROCEDURE_TERM, SQL_PROCEDURES,
-    SQL_ROW_UPDATES, SQL_SCHEMA_TERM, SQL_SEARCH_PATTERN_ESCAPE, SQL_SERVER_NAME,
-    SQL_SPECIAL_CHARACTERS, SQL_TABLE_TERM, SQL_USER_NAME, SQL_XOPEN_CLI_YEAR, 0
+    SQL_DRIVER_NAME, SQL_DRIVER_ODBC_VER, SQL_IDENTIFIER_QUOTE_CHAR, 0
 };
 static const int text_diags[] = {
-    SQL_DIAG_SQLSTATE, SQL_DIAG_MESSAGE_TEXT, SQL_DIAG_DYNAMIC_FUNCTION, SQL_DIAG_CLASS_ORIGIN,
-    SQL_DIAG_SUBCLASS_ORIGIN, SQL_DIAG_CONNECTION_NAME, SQL_DIAG_SERVER_NAME, 0
-};
-static const int text_attrs[] = {
-    SQL_ATTR_CURRENT_CATALOG, SQL_ATTR_TRACEFILE, SQL_ATTR_TRANSLATE_LIB, 0
+    SQL_DIAG_SQLSTATE, 0
 };
 
 SQLRETURN SQL_API SQLDriverConnectW(SQLHDBC dbc, SQLHWND hwnd, SQLWCHAR *in, SQLSMALLINT inlen,
                                     SQLWCHAR *out, SQLSMALLINT outmax, SQLSMALLINT *outlen,
                                     SQLUSMALLINT completion)
 {
-    char *conn = from_w(in, inlen), buf[4096] = "";
+    char *text = from_w(in, inlen), *conn = connect_string(text), buf[4096] = "";
     SQLSMALLINT n = 0;
     SQLLEN w;
     SQLRETURN rc;
+    REAL(SQLDriverConnect, (SQLHDBC, SQLHWND, SQLCHAR *, SQLSMALLINT, SQLCHAR *,
+                            SQLSMALLINT, SQLSMALLINT *, SQLUSMALLINT));
 
-    /* (not through SQLDriverConnect: that name is the driver manager's here) */
-    rc = give_w(driver_connect(dbc, hwnd, conn, (SQLCHAR *)buf, sizeof buf, &n, completion),
+    rc = give_w(real_SQLDriverConnect(dbc, hwnd, (SQLCHAR *)conn, SQL_NTS, (SQLCHAR *)buf,
+                                      sizeof buf, &n, completion),
                 buf, out, outmax, 0, &w);
     if (outlen && SQL_SUCCEEDED(rc))
         *outlen = w;
+    free(text);
     free(conn);
     return rc;
 }
@@ -1138,44 +913,21 @@ SQLRETURN SQL_API SQLGetInfoW(SQLHDBC dbc, SQLUSMALLINT type, SQLPOINTER val, SQ
     return rc;
 }
 
+/* The attributes asked for are numbers (the connection's state, autocommit). */
 SQLRETURN SQL_API SQLGetConnectAttrW(SQLHDBC dbc, SQLINTEGER attr, SQLPOINTER val,
                                      SQLINTEGER max, SQLINTEGER *len)
 {
-    char buf[2048] = "";
-    SQLINTEGER n = 0;
-    SQLLEN w;
-    SQLRETURN rc;
     REAL(SQLGetConnectAttr, (SQLHDBC, SQLINTEGER, SQLPOINTER, SQLINTEGER, SQLINTEGER *));
 
-    if (!listed(attr, text_attrs))
-        return real_SQLGetConnectAttr(dbc, attr, val, max, len);
-    rc = give_w(real_SQLGetConnectAttr(dbc, attr, buf, sizeof buf, &n), buf, val, max, 1, &w);
-    if (len)
-        *len = w;
-    return rc;
+    return real_SQLGetConnectAttr(dbc, attr, val, max, len);
 }
 
 SQLRETURN SQL_API SQLSetConnectAttrW(SQLHDBC dbc, SQLINTEGER attr, SQLPOINTER val,
                                      SQLINTEGER len)
 {
-    char *text;
-    SQLRETURN rc;
     REAL(SQLSetConnectAttr, (SQLHDBC, SQLINTEGER, SQLPOINTER, SQLINTEGER));
 
-    if (!listed(attr, text_attrs) || val == NULL)
-        return real_SQLSetConnectAttr(dbc, attr, val, len);
-    text = from_w(val, len == SQL_NTS ? SQL_NTS : len / (SQLINTEGER)sizeof(SQLWCHAR));
-    rc = real_SQLSetConnectAttr(dbc, attr, text, SQL_NTS);
-    free(text);
-    return rc;
-}
-
-SQLRETURN SQL_API SQLGetStmtAttrW(SQLHSTMT stmt, SQLINTEGER attr, SQLPOINTER val,
-                                  SQLINTEGER max, SQLINTEGER *len)
-{
-    REAL(SQLGetStmtAttr, (SQLHSTMT, SQLINTEGER, SQLPOINTER, SQLINTEGER, SQLINTEGER *));
-
-    return real_SQLGetStmtAttr(stmt, attr, val, max, len);
+    return real_SQLSetConnectAttr(dbc, attr, val, len);
 }
 
 SQLRETURN SQL_API SQLSetStmtAttrW(SQLHSTMT stmt, SQLINTEGER attr, SQLPOINTER val,
@@ -1184,39 +936,6 @@ SQLRETURN SQL_API SQLSetStmtAttrW(SQLHSTMT stmt, SQLINTEGER attr, SQLPOINTER val
     REAL(SQLSetStmtAttr, (SQLHSTMT, SQLINTEGER, SQLPOINTER, SQLINTEGER));
 
     return real_SQLSetStmtAttr(stmt, attr, val, len);
-}
-
-SQLRETURN SQL_API SQLGetDescFieldW(SQLHDESC desc, SQLSMALLINT rec, SQLSMALLINT field,
-                                   SQLPOINTER val, SQLINTEGER max, SQLINTEGER *len)
-{
-    char buf[1024] = "";
-    SQLINTEGER n = 0;
-    SQLLEN w;
-    SQLRETURN rc;
-    REAL(SQLGetDescField, (SQLHDESC, SQLSMALLINT, SQLSMALLINT, SQLPOINTER, SQLINTEGER,
-                           SQLINTEGER *));
-
-    if (!listed(field, text_fields))
-        return real_SQLGetDescField(desc, rec, field, val, max, len);
-    rc = give_w(real_SQLGetDescField(desc, rec, field, buf, sizeof buf, &n), buf, val, max, 1, &w);
-    if (len)
-        *len = w;
-    return rc;
-}
-
-SQLRETURN SQL_API SQLSetDescFieldW(SQLHDESC desc, SQLSMALLINT rec, SQLSMALLINT field,
-                                   SQLPOINTER val, SQLINTEGER len)
-{
-    char *text;
-    SQLRETURN rc;
-    REAL(SQLSetDescField, (SQLHDESC, SQLSMALLINT, SQLSMALLINT, SQLPOINTER, SQLINTEGER));
-
-    if (!listed(field, text_fields) || val == NULL)
-        return real_SQLSetDescField(desc, rec, field, val, len);
-    text = from_w(val, len == SQL_NTS ? SQL_NTS : len / (SQLINTEGER)sizeof(SQLWCHAR));
-    rc = real_SQLSetDescField(desc, rec, field, text, SQL_NTS);
-    free(text);
-    return rc;
 }
 
 /* The catalog calls FillSchema makes: their names (NULL stays NULL) go in UTF-8. */
@@ -1254,20 +973,6 @@ SQLRETURN SQL_API SQLSpecialColumnsW(SQLHSTMT stmt, SQLUSMALLINT type, SQLWCHAR 
                              SQLUSMALLINT));
 
     rc = real_SQLSpecialColumns(stmt, type, NAME(0), NAME(1), NAME(2), scope, nullable);
-    free_names(v);
-    return rc;
-}
-
-SQLRETURN SQL_API SQLStatisticsW(SQLHSTMT stmt, SQLWCHAR *a, SQLSMALLINT an, SQLWCHAR *b,
-                                 SQLSMALLINT bn, SQLWCHAR *c, SQLSMALLINT cn,
-                                 SQLUSMALLINT unique, SQLUSMALLINT accuracy)
-{
-    char *v[4] = { arg(a, an), arg(b, bn), arg(c, cn), NULL };
-    SQLRETURN rc;
-    REAL(SQLStatistics, (SQLHSTMT, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT, SQLCHAR *,
-                         SQLSMALLINT, SQLUSMALLINT, SQLUSMALLINT));
-
-    rc = real_SQLStatistics(stmt, NAME(0), NAME(1), NAME(2), unique, accuracy);
     free_names(v);
     return rc;
 }
