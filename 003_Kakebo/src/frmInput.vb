@@ -1151,6 +1151,11 @@ Partial Friend Class frmInput
                                     .Field(colMain.sFrTableField, -1) = vntData
                                     .RowUpDate(-1)
                                 End With
+                                With KeyRec
+                                    .AddNew(-1)
+                                    .Field(colMain.sFrTableKey, -1) = lngKey
+                                    .RowUpDate(-1)
+                                End With
                                 usrFlg.FieldObj(nRow, colMain.ipointx) = lngKey
                                 vntTable = vntData
                                 Exit Do

@@ -98,13 +98,16 @@ Public Class InputTests
         ' Add mode numbers after the table's highest key and refuses a key the table holds.
         Dim frm As New AddForm()
         frm.Open(1)
-        Fill(frm, 0, "2026", "12", "4", "食費", "パン", "100", "太郎")
+        Fill(frm, 0, "2026", "12", "4", "衣料", "パン", "100", "太郎")
+        ' Two new names in one lookup column get two keys of their own.
+        Fill(frm, 1, "2026", "12", "5", "医療", "パン", "800", "太郎")
         frm.Grid.PasteClip_CellSet(0, frm.ColOf("buy_no"), "3")
         Assert.Equal("5", Check(frm))
         frm.Grid.PasteClip_CellSet(0, frm.ColOf("buy_no"), "")
         frm.tsbtnSave.PerformClick()
         frm.Close()
-        Assert.Equal("4|100", Sql(objPub, "SELECT buy_no, buy_kinaaku FROM buy_tbl WHERE buy_no > 3"))
+        Assert.Equal("100|衣料 800|医療", Sql(objPub, "SELECT buy_kinaaku, bunr_namae FROM buy_tbl LEFT JOIN bunr_tbl ON buy_bunruino = bunr_no WHERE buy_no > 3 ORDER BY buy_kinaaku"))
+        Assert.Equal("4", Sql(objPub, "SELECT COUNT(DISTINCT bunr_no) FROM bunr_tbl"))
     End Sub
 
     <Fact>
