@@ -753,8 +753,8 @@ Partial Friend Class frmInput
 
     End Sub
     ''' <summary>
-    ''' Builds SELECT * over the main table, with one LEFT OUTER JOIN per lookup column flagged
-    ''' blInputPlus. Each join is wrapped in parentheses around everything before it. With lookups A
+    ''' Builds SELECT * over the main table, with one LEFT OUTER JOIN per lookup column, flagged
+    ''' blInputPlus or not. Each join is wrapped in parentheses around everything before it. With lookups A
     ''' and B: "SELECT * FROM  (  ( Main) LEFT OUTER JOIN A ON Main.x = A.k) LEFT OUTER JOIN B ON
     ''' Main.y = B.k". Main rows with a null or unmatched key are kept.
     ''' </summary>
@@ -774,23 +774,21 @@ Partial Friend Class frmInput
         '外部キーフィールドへの参照は全てこのループで行っている
         Dim fNum As Integer
         For fNum = 1 To mFrCols.Length - 1
-            If mFrCols(fNum).blInputPlus Then
-                Dim ColNum As Integer
-                ColNum = mFrCols(fNum).iFrColNumber
-                sTables = " ( " & sTables
-                With mCols(ColNum)
-                    strSBuff.Append(") LEFT OUTER JOIN ")
-                    strSBuff.Append(.sFrTableName)
-                    strSBuff.Append(" ON ")
-                    strSBuff.Append(sName)
-                    strSBuff.Append(".")
-                    strSBuff.Append(.sFieldName)
-                    strSBuff.Append(" = ")
-                    strSBuff.Append(.sFrTableName)
-                    strSBuff.Append(".")
-                    strSBuff.Append(.sFrTableKey)
-                End With
-            End If
+            Dim ColNum As Integer
+            ColNum = mFrCols(fNum).iFrColNumber
+            sTables = " ( " & sTables
+            With mCols(ColNum)
+                strSBuff.Append(") LEFT OUTER JOIN ")
+                strSBuff.Append(.sFrTableName)
+                strSBuff.Append(" ON ")
+                strSBuff.Append(sName)
+                strSBuff.Append(".")
+                strSBuff.Append(.sFieldName)
+                strSBuff.Append(" = ")
+                strSBuff.Append(.sFrTableName)
+                strSBuff.Append(".")
+                strSBuff.Append(.sFrTableKey)
+            End With
         Next
 
         'データレコードの取得準備

@@ -114,6 +114,8 @@ Public Class InputTests
     Public Sub EditModeShowsTheNamesAndSavesAChangeAndADeletion()
         Dim objPub As clsPublic = NewDb()
         Purchases(objPub)
+        ' 分類 with 自動入力補完 off still shows and saves its names.
+        modProfile.Win32Wrap.WritePrivateProfileString("buy_tbl", "COL( 05 )InputPlus", "0", objPub.sInitFilePath)
 
         Dim frm As New EditForm()
         frm.Open(1)
@@ -122,10 +124,12 @@ Public Class InputTests
         Assert.Equal("洗剤", frm.Grid.Field(1, frm.ColOf("buy_naiyouno")))
 
         frm.Grid.PasteClip_CellSet(1, frm.ColOf("buy_kinaaku"), "1800")
+        frm.Grid.PasteClip_CellSet(1, frm.ColOf("buy_bunruino"), "食費")
         frm.Grid.RowDelWithNum(2, 1)
         frm.tsbtnSave.PerformClick()
         frm.Close()
-        Assert.Equal("1|320 2|1800", Sql(objPub, "SELECT buy_no, buy_kinaaku FROM buy_tbl ORDER BY buy_no"))
+        Assert.Equal("1|320|食費 2|1800|食費", Sql(objPub, "SELECT buy_no, buy_kinaaku, bunr_namae FROM buy_tbl LEFT JOIN bunr_tbl ON buy_bunruino = bunr_no ORDER BY buy_no"))
+        Assert.Equal("2|食費 3|日用品", Sql(objPub, "SELECT bunr_no, bunr_namae FROM bunr_tbl ORDER BY bunr_no"))
     End Sub
 
     <Fact>
