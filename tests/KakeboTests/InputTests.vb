@@ -103,19 +103,24 @@ Public Class InputTests
         ' Add mode numbers after the table's highest key and refuses a key the table holds.
         Dim frm As New AddForm()
         frm.Open(1)
-        Fill(frm, 0, "2026", "12", "4", "食費", "パン", "100", "太郎")
+        Fill(frm, 0, "2026", "12", "4", "衣料", "パン", "100", "太郎")
+        ' Two new names in one lookup column get two keys of their own.
+        Fill(frm, 1, "2026", "12", "5", "医療", "パン", "800", "太郎")
         frm.Grid.PasteClip_CellSet(0, frm.ColOf("buy_no"), "3")
         Assert.Equal("5", Check(frm))
         frm.Grid.PasteClip_CellSet(0, frm.ColOf("buy_no"), "")
         frm.tsbtnSave.PerformClick()
         frm.Close()
-        Assert.Equal("4|100", Sql(objPub, "SELECT buy_no, buy_kinaaku FROM buy_tbl WHERE buy_no > ?", 3))
+        Assert.Equal("100|衣料 800|医療", Sql(objPub, "SELECT buy_kinaaku, bunr_namae FROM buy_tbl LEFT JOIN bunr_tbl ON buy_bunruino = bunr_no WHERE buy_no > ? ORDER BY buy_kinaaku", 3))
+        Assert.Equal("4", Sql(objPub, "SELECT COUNT(DISTINCT bunr_no) FROM bunr_tbl"))
     End Sub
 
     <Fact>
     Public Sub EditModeShowsTheNamesAndSavesAChangeAndADeletion()
         Dim objPub As clsPublic = NewDb()
         Purchases(objPub)
+        ' 分類 with 自動入力補完 off still shows and saves its names.
+        modProfile.Win32Wrap.WritePrivateProfileString("buy_tbl", "COL( 05 )InputPlus", "0", objPub.sInitFilePath)
 
         Dim frm As New EditForm()
         frm.Open(1)
@@ -124,10 +129,12 @@ Public Class InputTests
         Assert.Equal("洗剤", frm.Grid.Field(1, frm.ColOf("buy_naiyouno")))
 
         frm.Grid.PasteClip_CellSet(1, frm.ColOf("buy_kinaaku"), "1800")
+        frm.Grid.PasteClip_CellSet(1, frm.ColOf("buy_bunruino"), "食費")
         frm.Grid.RowDelWithNum(2, 1)
         frm.tsbtnSave.PerformClick()
         frm.Close()
-        Assert.Equal("1|320 2|1800", Sql(objPub, "SELECT buy_no, buy_kinaaku FROM buy_tbl ORDER BY buy_no"))
+        Assert.Equal("1|320|食費 2|1800|食費", Sql(objPub, "SELECT buy_no, buy_kinaaku, bunr_namae FROM buy_tbl LEFT JOIN bunr_tbl ON buy_bunruino = bunr_no ORDER BY buy_no"))
+        Assert.Equal("2|食費 3|日用品", Sql(objPub, "SELECT bunr_no, bunr_namae FROM bunr_tbl ORDER BY bunr_no"))
     End Sub
 
     <Fact>
