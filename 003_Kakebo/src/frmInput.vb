@@ -411,7 +411,7 @@ Partial Friend Class frmInput
             Dim nState As Short '上昇順になっているか降順になっているか調べる 0:無し 1:上昇 2:降順
             For nState = 0 To 1
                 Dim mRow As Integer
-                For mRow = .FixedRows To .MaxRow - 2
+                For mRow = 0 To .MaxRow - 2
                     Dim nRTn As Short
                     nRTn = 0
                     'ソート対象の 2 行間のデータを比較
@@ -463,7 +463,7 @@ Partial Friend Class frmInput
                         Exit For
                     End If
                 Next mRow
-                If Not (mRow = .FixedRows) And mRow = .MaxRow - 1 Then
+                If Not (mRow = 0) And mRow = .MaxRow - 1 Then
                     Select Case nState
                         Case 0
                             menmSrtOrder = clsPublic.SORTORDER.DOWN
@@ -2015,7 +2015,7 @@ Partial Friend Class frmInput
 
             Col0 = .Col
             Row0 = .Row
-            FixRiw = .FixedRows
+            FixRiw = 0
             FixCol = .FixedCols
             MaxRowv = .MaxRow
             MaxColv = .MaxCol
@@ -2101,7 +2101,7 @@ Partial Friend Class frmInput
         Dim str0, str1 As String
 
         With usrFlg
-            For rowOki = CInt(.FixedRows) To CInt(.MaxRow - 1)
+            For rowOki = 0 To CInt(.MaxRow - 1)
                 For colOki = CInt(.FixedCols) To CInt(.MaxCol - 1)
                     str0 = .Field(rowOki, colOki)
                     str1 = Trim_CutLBigOnly(str0)

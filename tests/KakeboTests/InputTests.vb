@@ -103,9 +103,10 @@ Public Class InputTests
         ' Add mode numbers after the table's highest key and refuses a key the table holds.
         Dim frm As New AddForm()
         frm.Open(1)
-        Fill(frm, 0, "2026", "12", "4", "衣料", "パン", "100", "太郎")
+        ' A space typed after a name is trimmed before the save, whichever row it ends up in.
+        Fill(frm, 0, "2026", "12", "4", "衣料 ", "パン", "100", "太郎")
         ' Two new names in one lookup column get two keys of their own.
-        Fill(frm, 1, "2026", "12", "5", "医療", "パン", "800", "太郎")
+        Fill(frm, 1, "2026", "12", "5", "医療 ", "パン", "800", "太郎")
         frm.Grid.PasteClip_CellSet(0, frm.ColOf("buy_no"), "3")
         Assert.Equal("5", Check(frm))
         frm.Grid.PasteClip_CellSet(0, frm.ColOf("buy_no"), "")
@@ -210,6 +211,10 @@ Public Class InputTests
         frm.mnuEditSearchDown.PerformClick()
         frm.mnuEditSearchDown.PerformClick()
         Assert.Equal(2, frm.Grid.Row)
+        ' Upward the search reaches the first row.
+        frm.tsTxtSearch.Text = "パン"
+        frm.mnuEditSearchUp.PerformClick()
+        Assert.Equal(0, frm.Grid.Row)
         frm.Close()
     End Sub
 
