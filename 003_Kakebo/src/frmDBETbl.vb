@@ -972,6 +972,8 @@ Public Class frmDBETbl
     Private Sub tstxtColName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles tstxtColName.TextChanged
 
+        If mblnCmboSet_FromCode Then Exit Sub       'コードから変更
+
         Dim nLoop As Integer
         Dim strX As String = GetTrim(tstxtColName.Text)      '半角空白及び先頭・末尾の改行,Tabをトリム
 

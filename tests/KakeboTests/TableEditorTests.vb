@@ -181,6 +181,11 @@ Public Class TableEditorTests
         Assert.True(frm.tsTxtTableNameJP.TextBox.Width >= 150)
         SelectColumn(frm, 2)
         Assert.Equal("buy_year", frm.tstxtColName.Text)
+        ' Selecting another column renames nothing.
+        SelectColumn(frm, 3)
+        Assert.DoesNotContain("重複", frm.tslMsg.Text)
+        Assert.Equal({"buy_year", "buy_month"}, {Table(1).typCols(2).sFieldName, Table(1).typCols(3).sFieldName})
+        SelectColumn(frm, 2)
         frm.tstxtColTypeSize.Text = "12"
         AddColumn(frm, "支払方法", "buy_payment", 2, 20)
         frm.cmdClose.PerformClick()
