@@ -209,6 +209,8 @@ Public Class clsBackGrad
         End With
         g4.Dispose()
         g4 = Nothing
+        bmp2.Dispose()
+        bmp2 = Nothing
 
         '== Clear image
         If Not mbmpImage Is Nothing Then
