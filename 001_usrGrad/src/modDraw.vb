@@ -46,6 +46,7 @@ Module modDraw
                 pen.Color = GetMidColor(Per, clrSta, clrEnd)
                 g.DrawLine(pen, rect.Left, i, rect.Right, i)
             Next i
+            pen.Dispose()
         End Sub
         ''' <summary>
         ''' Works like DrawGraduation but draws vertical lines from Left to Right inclusive. In
@@ -82,6 +83,7 @@ Module modDraw
                 pen.Color = GetMidColor(Per, clrSta, clrEnd)
                 g.DrawLine(pen, i, rect.Top, i, rect.Bottom)
             Next i
+            pen.Dispose()
         End Sub
         ''' <summary>
         ''' dblPow is the weight of the start colour: 1 gives clrSta and 0 gives clrEnd. DarkGray
