@@ -79,7 +79,11 @@ Public Class usrGradList
             With mobjAnimeInf
                 .intToPos = value
 
-                If .intToPos = .intCurPos Then Exit Property
+                If .intToPos = .intCurPos Then
+                    .dblCurPos = .intToPos
+                    Me.DrawList()
+                    Exit Property
+                End If
 
                 If .intCurPos = -1 Then
                     .intCurPos = 0
@@ -127,7 +131,7 @@ Public Class usrGradList
 
     Public Sub SetItems(ByVal arList As ArrayList)
 
-        If marStrList IsNot Nothing Then
+        If marStrList IsNot Nothing AndAlso marStrList IsNot arList Then
 
             ' The previous list is emptied in place, so a caller still holding that list sees it
             ' empty.
@@ -147,11 +151,13 @@ Public Class usrGradList
         ' The list is stored by reference and is not copied. GetItems hands back this same object.
         marStrList = arList
 
+        If mobjAnimeInf Is Nothing Then mobjAnimeInf = New clsAnimeInf
+
         If marStrList Is Nothing OrElse marStrList.Count = 0 Then
             timListMove.Enabled = False
             timListMove.Stop()
-            ' SetItems assumes Load has already created mobjAnimeInf. A value of -1 means there is
-            ' no row, and DrawDramList draws only the background in that case.
+            ' A value of -1 means there is no row, and DrawDramList draws only the background in
+            ' that case.
             mobjAnimeInf.intCurPos = -1
             mobjAnimeInf.intToPos = -1
         Else
@@ -205,14 +211,16 @@ Public Class usrGradList
 
         mbmpDram = New Bitmap(picFrame.Width, picFrame.Height)
         mbmpBack = New Bitmap(picFrame.Width, picFrame.Height)
-        marStrList = Nothing
+        If mobjAnimeInf Is Nothing Then
+            marStrList = Nothing
 
-        mobjAnimeInf = New clsAnimeInf
-        With mobjAnimeInf
-            .dblCurPos = -1
-            .intCurPos = -1
-            .intToPos = -1
-        End With
+            mobjAnimeInf = New clsAnimeInf
+            With mobjAnimeInf
+                .dblCurPos = -1
+                .intCurPos = -1
+                .intToPos = -1
+            End With
+        End If
 
         Me.picFrame.BorderStyle = Windows.Forms.BorderStyle.Fixed3D
 
@@ -503,8 +511,8 @@ Public Class usrGradList
 
         Dim clrSta As Color
 
-        clrSta = Color.Black
-        clrEnd = Color.White
+        clrSta = mclrGraSta
+        clrEnd = mclrGraEnd
 
         rctDraw.X = 0
         rctDraw.Y = 0
@@ -642,6 +650,8 @@ Public Class usrGradList
 
         fntDraw = Me.GetDrawStringFont()
         sizDraw = grp.MeasureString(strDraw, fntDraw)
+        fntDraw.Dispose()
+        fntDraw = Nothing
 
         rctDraw.X = 20
         rctDraw.Y = Me.picFrame.Height / 2 - sizDraw.Height / 2
@@ -697,7 +707,6 @@ Public Class usrGradList
         dblBetaDash = 0
         i = intIdxCenter + 1
         If i <= Me.marStrList.Count - 1 Then
-            dblBeta = dblBetaDash
             For i = i To arDispStrs.Count - 1
 
                 ' Rows below the centre use blnMinusRad, so dblBetaDash goes negative and Y moves
