@@ -282,6 +282,7 @@ Public Class clsDBRecord
         '' set record matrix
         '' if dataset set value this vector #3
         For intRow As Integer = 0 To mobjDataSet.Tables(0).Rows.Count - 1 Step 1
+            If mobjDataSet.Tables(0).Rows.Item(intRow).RowState = DataRowState.Deleted Then Continue For
             Dim arRow As New ArrayList
             ' Slot 0 links this entry back to its DataRow after sorting.
             arRow.Add(intRow)
@@ -301,6 +302,7 @@ Public Class clsDBRecord
         ' ArrayList.Sort is unstable, so rows with equal keys can change order between sorts.
         marTable.Sort(objComparer)
         objComparer = Nothing
+        mnRowCount = marTable.Count
     End Sub
 
     ''' <summary>
@@ -349,7 +351,9 @@ Public Class clsDBRecord
             If nRow = -1 Then nRow = mintCurrentRow
 
             arRowData = CType(marTable(nRow), ArrayList)
-            objRet = arRowData.Item(CInt(mhshCols(strField)))
+            Dim objCol As DataColumn = mobjDataSet.Tables(0).Columns(strField)
+            If objCol Is Nothing Then Throw New Exception("指定カラムがありません。")
+            objRet = arRowData.Item(CInt(mhshCols(objCol.ColumnName)))
             ' 取得値はそのまま
             Field = objRet
             objRet = Nothing
@@ -361,7 +365,9 @@ Public Class clsDBRecord
             arRowData = CType(marTable(nRow), ArrayList)
             ' Writes both the sorted copy and the DataRow found through slot 0; only the DataRow
             ' change is saved by BatchUpdate.
-            arRowData.Item(CInt(mhshCols(strField))) = Value
+            Dim objCol As DataColumn = mobjDataSet.Tables(0).Columns(strField)
+            If objCol Is Nothing Then Throw New Exception("指定カラムがありません。")
+            arRowData.Item(CInt(mhshCols(objCol.ColumnName))) = Value
             Dim intID As Integer
             intID = CInt(arRowData.Item(0))
             mobjDataSet.Tables(0).Rows.Item(intID).Item(strField) = Value
@@ -402,8 +408,21 @@ Public Class clsDBRecord
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub BatchUpdate()
+        Dim arDeleted As New ArrayList
+        For intRow As Integer = mobjDataSet.Tables(0).Rows.Count - 1 To 0 Step -1
+            If mobjDataSet.Tables(0).Rows.Item(intRow).RowState = DataRowState.Deleted Then arDeleted.Add(intRow)
+        Next intRow
         '' データソースの更新
         mobjAdapter.Update(mobjDataSet)
+        For Each intDel As Integer In arDeleted
+            ShiftRowIndexes(intDel)
+        Next
+    End Sub
+
+    Private Sub ShiftRowIndexes(ByVal intRemoved As Integer)
+        For Each arRow As ArrayList In marTable
+            If CInt(arRow.Item(0)) > intRemoved Then arRow.Item(0) = CInt(arRow.Item(0)) - 1
+        Next
     End Sub
 
     ''' <summary>
@@ -566,7 +585,7 @@ Public Class clsDBRecord
         arRowData = New ArrayList
         If marTable.Count > 0 Then
             Dim ar As ArrayList = marTable.Item(0)
-            intFld = ar.Count
+            intFld = ar.Count - 1
         Else
             intFld = ColCount
         End If
@@ -600,11 +619,13 @@ Public Class clsDBRecord
         If nRow <> -1 Then mintCurrentRow = nRow
         Dim arRowData As ArrayList
         arRowData = CType(marTable.Item(mintCurrentRow), ArrayList)
+        Dim intCnt As Integer = mobjDataSet.Tables(0).Rows.Count
         ' Marks the row for deletion at the next BatchUpdate.
         mobjDataSet.Tables(0).Rows.Item(CInt(arRowData.Item(0))).Delete()
         mnRowCount -= 1
         ' Later entries move up one place, so the current row number now points at the next row.
         marTable.Remove(arRowData)
+        If mobjDataSet.Tables(0).Rows.Count < intCnt Then ShiftRowIndexes(CInt(arRowData.Item(0)))
     End Sub
 
     ''' <summary>
