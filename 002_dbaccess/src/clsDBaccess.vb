@@ -15,6 +15,7 @@ Public Class clsDBAccess
     ''' </summary>
     Private mobjDBCn As OdbcConnection
     Private mstrDBFileName As String
+    Private mobjTrans As OdbcTransaction
     ''' <summary>
     ''' データベースに接続
     ''' </summary>
@@ -68,6 +69,7 @@ Public Class clsDBAccess
         If Not (mobjDBCn Is Nothing) Then
             mobjDBCn.Close()
             mobjDBCn.Dispose()
+            mobjTrans = Nothing
             mobjDBCn = Nothing
         End If
     End Sub
@@ -77,8 +79,9 @@ Public Class clsDBAccess
     ''' </summary>
     ''' <remarks></remarks>
     Public Function ExecQry(ByVal strSql As String) As Boolean
-        ' Runs on the connection as it is, with no transaction attached to the command.
+        ' Runs on the connection, inside the pending transaction when one has been begun.
         Dim mobjCmd As New OdbcCommand(strSql, mobjDBCn)
+        mobjCmd.Transaction = mobjTrans
         ExecQry = False
         Try
             Dim nRowCount As Integer
@@ -87,6 +90,8 @@ Public Class clsDBAccess
             ExecQry = True
         Catch ex As Exception
             Throw ex
+        Finally
+            mobjCmd.Dispose()
         End Try
     End Function
 
@@ -323,6 +328,7 @@ Done_GetColumns:
     Public Function BeginTrans() As Integer
         Dim objTrans As OdbcTransaction
         objTrans = mobjDBCn.BeginTransaction()
+        mobjTrans = objTrans
         ' Numbers start at 0 for each clsDBAccess object and are needed for commit or rollback.
         BeginTrans = clsPublic.Trans.Add(Me, objTrans)
     End Function
@@ -354,6 +360,7 @@ Done_GetColumns:
         End If
         ' The number is dropped after commit or rollback, so each number can be ended only once.
         clsPublic.Trans.Delete(Me, nTransNo)
+        If objTrans Is mobjTrans Then mobjTrans = Nothing
     End Sub
 
     ''' <summary>
