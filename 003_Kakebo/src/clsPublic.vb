@@ -65,6 +65,7 @@ Friend Class clsPublic
                     typCols(i).sJPName = .typCols(i).sJPName
                     typCols(i).Visible = .typCols(i).Visible
                     typCols(i).nOldColNum = .typCols(i).nOldColNum
+                    typCols(i).blnDeleted = .typCols(i).blnDeleted
                 End With
             Next
         End Sub
