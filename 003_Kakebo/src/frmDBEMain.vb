@@ -156,7 +156,8 @@ Public Class frmDBEMain
         Const cstrOpen As String = ">>>"
 
         ' Both panels shown puts lblDB at 107. Only the database panel shown moves it up to 34.
-        ' Any other case sets both captions to ">>>" and leaves lblDB.Top as it was.
+        ' Any other case sets the database caption to ">>>", the table caption by its panel, and
+        ' leaves lblDB.Top as it was.
         If blnViewTbl And blnViewDb Then
             strViewTbl = cstrClose
             lblDB.Top = 107
@@ -166,7 +167,7 @@ Public Class frmDBEMain
             lblDB.Top = 34
             strViewDb = cstrClose
         Else
-            strViewTbl = cstrOpen
+            If blnViewTbl Then strViewTbl = cstrClose Else strViewTbl = cstrOpen
             strViewDb = cstrOpen
         End If
 
