@@ -61,9 +61,9 @@ Public Class frmDBETbl
             If dgvPreview.RowCount > 0 And dgvPreview.ColumnCount > 0 Then
                 dgvPreview.CurrentCell = dgvPreview.Item(0, 0)
             End If
-            ' Reload_ToolBars clears the flag on return, so this call updates the toolbar only
-            ' when blnTbl is True. With blnTbl False the flag is still up and the call returns at
-            ' once.
+            ' The flag is lowered first, so this call updates the toolbar whether or not blnTbl is
+            ' True.
+            mblnCmboSet_FromCode = False
             dgvPreview_SelectionChanged(dgvPreview, Nothing)
         End If
 
@@ -409,15 +409,13 @@ Public Class frmDBETbl
         SetColInf(mnCurColNo)
         mfrmParent.SetChangedFlag()
 
-        '削除した保存項目を参照している他テーブルの外部参照を解除する
+        '削除した保存項目を参照している外部参照（自テーブルを含む）を解除する
         For nLoop = 1 To marTbls.Count - 1
-            If nLoop = mnTblNo Then Continue For
-
             Dim objTmp As clsPublic.clsTableInf = marTbls(nLoop)
             If objTmp.blnDeleted Then Continue For    '廃棄アイテム
 
-            ' Any column in another table whose key or shown field named the deleted field loses
-            ' its whole reference.
+            ' Any column, in this table or another, whose key or shown field named the deleted
+            ' field loses its whole reference.
             Dim blnCheck As Boolean = False
             For nCol As Integer = 1 To objTmp.typCols.Length - 1
                 With objTmp.typCols(nCol)
@@ -605,7 +603,7 @@ Public Class frmDBETbl
                 If objTmp.frmDBEtbl IsNot Nothing Then
                     ' Other open editors rebuild their table list so that their reference combos
                     ' show the new name.
-                    objTmp.frmDBEtbl.UpdateDispInf(True, False)
+                    objTmp.frmDBEtbl.UpdateDispInf(True, True)
                 End If
             End If
         Next
@@ -680,6 +678,15 @@ Public Class frmDBETbl
                 Next
 
             End If
+        Next
+
+        '自テーブル内の参照も更新する
+        For nCol As Integer = 1 To mobjTbl.typCols.Length - 1
+            With mobjTbl.typCols(nCol)
+                If .blnDeleted Then Continue For    '廃棄アイテム
+                If Not IsHaveFrKey(mobjTbl.typCols(nCol)) Then Continue For
+                If .sFrTableName = strNameBefore Then .sFrTableName = mobjTbl.strName
+            End With
         Next
 
     End Sub
@@ -896,7 +903,7 @@ Public Class frmDBETbl
                                 If .sFrTableField = mobjTbl.typCols(mnCurColNo).sFieldName Then
                                     If .iChkInputTxtLen <> mobjTbl.typCols(mnCurColNo).iChkInputTxtLen Then
                                         .iChkInputTxtLen = mobjTbl.typCols(mnCurColNo).iChkInputTxtLen
-
+                                        blnCheck = True
                                     End If
                                 End If
                             End If
@@ -935,7 +942,7 @@ Public Class frmDBETbl
             If mobjTbl.typCols(nLoop).blnDeleted Then Continue For      '廃棄アイテム
 
             '保存項目名が重複していれば
-            If mobjTbl.typCols(nLoop).sJPName = tstxtColNameJP.Text Then
+            If tstxtColNameJP.Text <> "" AndAlso mobjTbl.typCols(nLoop).sJPName = tstxtColNameJP.Text Then
                 tslMsg.Text = "エラー：保存項目名が他の保存項目名と重複したため保存項目名を変更しました。"
 
                 tstxtColNameJP.Text = AddNameNum(tstxtColNameJP.Text, True)
@@ -987,7 +994,7 @@ Public Class frmDBETbl
             If nLoop = mnCurColNo Then Continue For     '自分自身は比較対象にしない。
             If mobjTbl.typCols(nLoop).blnDeleted Then Continue For      '廃棄アイテム
             'DB上保存項目名が重複していれば
-            If mobjTbl.typCols(nLoop).sFieldName = tstxtColName.Text Then
+            If tstxtColName.Text <> "" AndAlso mobjTbl.typCols(nLoop).sFieldName = tstxtColName.Text Then
                 tslMsg.Text = "エラー：DB上保存項目名が他の保存項目名と重複したため保存項目名を変更しました。"
                 tstxtColName.Text = AddNameNum(tstxtColName.Text, False)
                 Exit For
@@ -1659,6 +1666,7 @@ Public Class frmDBETbl
             tscmbColType.SelectedIndex = nType
             '数値型、文字列型のサイズ指定コンボボックス設定
             tstxtColTypeSize.Text = .typCols(nColNo).iChkInputTxtLen.ToString
+            mstrLastColTypeSize = tstxtColTypeSize.Text
 
             tstxtColTypeSize.Enabled = blnBuffer
 
@@ -1734,6 +1742,7 @@ Public Class frmDBETbl
                 '参照先テーブルの処理
                 For nLoop = 1 To marTbls.Count - 1
                     objTmp = marTbls(nLoop)
+                    If objTmp.blnDeleted Then Continue For      '廃棄アイテム
 
                     ' Matching here ignores case, while the delete, rename and sample code compare
                     ' names exactly.
