@@ -391,7 +391,7 @@ Public Class frmDBEcTbls
 
     Private Sub picCursol_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles picCursol.LostFocus
 
-        Me.Visible = False
+        picCursol.Visible = False
         mnLastSelTblNo = -1
 
     End Sub
@@ -460,7 +460,7 @@ Public Class frmDBEcTbls
         ' is only marked deleted. Example: Table1 and Table3 give Table4.
         For nTblNo = 1 To marTbls.Count - 1
             objTblInf = clsPublic.clsTableInf.GetTblInf(marTbls, nTblNo)
-            str = objTblInf.strName.Substring(0, strDefName.Length)
+            str = Microsoft.VisualBasic.Left(objTblInf.strName, strDefName.Length)
             If str = strDefName Then
                 str = objTblInf.strName.Substring(strDefName.Length)
                 If Integer.TryParse(str, nNo) Then
@@ -1258,6 +1258,9 @@ errh:
 
         End With
 
+        gr.Dispose()
+        gr = Nothing
+
 
         ' The bitmap stays owned by the entry in bmpTbls and is disposed on the next redraw or in
         ' ClearTblInfs.
@@ -1541,30 +1544,35 @@ fin:
         blnRet = UpdateMdb_DelTbl(objDBcn)
         If blnRet = False Then
             'データベース編集失敗！
+            objDBcn.DisConnect()
             Return False
         End If
 
         blnRet = UpdateMdb_AddNewTbl(objDBcn)
         If blnRet = False Then
             'データベース編集失敗！
+            objDBcn.DisConnect()
             Return False
         End If
 
         blnRet = UpdateMdb_DelCol(objDBcn)
         If blnRet = False Then
             'データベース編集失敗！
+            objDBcn.DisConnect()
             Return False
         End If
 
         blnRet = UpdateMdb_AddCol(objDBcn)
         If blnRet = False Then
             'データベース編集失敗！
+            objDBcn.DisConnect()
             Return False
         End If
 
         blnRet = UpdateMdb_UpdateCol(objDBcn)
         If blnRet = False Then
             'データベース編集失敗！
+            objDBcn.DisConnect()
             Return False
         End If
 
