@@ -241,7 +241,7 @@ Public Class frmInpList
 
                 While (dttClose > Date.Now)
                     System.Windows.Forms.Application.DoEvents()
-                    If mblnTimerRunning = True Then Exit While
+                    If mblnTimerRunning = False Then Exit While
                 End While
             End If
 
