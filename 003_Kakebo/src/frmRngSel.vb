@@ -520,6 +520,7 @@ Friend Class frmRngSel
 
                     If blnDelOK = True Then
                         KeyCode = 0
+                        eventArgs.SuppressKeyPress = True
                     Else
                         .SelectionStart = nSelStart
                         .SelectionLength = nSelLen
@@ -911,7 +912,8 @@ EventExitSub:
         strTbls(0) = ""
 
         strCheck = RchCond.Text
-        nLen = Len(strCheck)
+        ' Spaces and line breaks after the last token are no characters left over.
+        nLen = Len(strCheck.TrimEnd(" "c, ControlChars.Cr, ControlChars.Lf))
 
         nSearch = 1
         strRtn = ChkRchCondRule_Sub(strCheck, nSearch, strSql, strTbls)
@@ -1367,7 +1369,7 @@ EventExitSub:
                 While intSearch <= nOrigLen
                     strTarget = Mid(strOrig, intSearch, 1)
                     Select Case strTarget
-                        Case "(", ")", vbCrLf, vbCr, " ", "<", ">", "="
+                        Case "(", ")", vbCrLf, vbCr, vbLf, " ", "<", ">", "="
                             '新しい処理に移れる場所までポジションを戻す
                             intSearch = intSearch - 1
                             Exit While
