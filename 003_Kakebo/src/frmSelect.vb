@@ -120,24 +120,24 @@ Friend Class frmSelect
         Dim intNum As Integer
 
         Dim arFrm As ArrayList = ObjPublic.GetForms()
-        ' Picks the window's sequence number. Scanning in list order, a number above the current
-        ' candidate stops the search, e.g. windows 1 and 3 give 2, windows 1 and 2 give 3.
+        Dim arUsed As New ArrayList()
+        ' Picks the window's sequence number. The smallest number not used by an open window of
+        ' this table is taken, e.g. windows 1 and 3 give 2, windows 1 and 2 give 3.
         For intNum = 0 To arFrm.Count - 1 Step 1
             frm = CType(arFrm(intNum), Form)
             If TypeOf frm Is frmSum Then
-                Dim strSn As String = VB.Left(CType(frm.Tag, String), VB.Len(strSerch))
-                If strSn = strSerch Then
+                Dim strSn As String = VB.Left(CType(frm.Tag, String), VB.Len(strSerch) + 2)
+                If strSn = strSerch & "  " Then
                     'ポストフィックスの数字を算出する
                     Dim strNum As String = VB.Mid(CType(frm.Tag, String), VB.Len(strSerch) + 2)
 
-                    If CShort(strNum) > intSameNum Then
-                        Exit For
-                    Else
-                        intSameNum += 1
-                    End If
+                    arUsed.Add(CShort(strNum))
                 End If
             End If
         Next
+        Do While arUsed.Contains(intSameNum)
+            intSameNum += 1
+        Loop
 
 
         _frmSum = New frmSum()
