@@ -1147,7 +1147,7 @@ Friend Class frmSum
                 ' gives 250. The "/" is computed as Double and rounded when it is stored in the
                 ' Long.
                 lngPer = lngTmp * mlngGRAPH_MAXVALUE
-                lngPer = lngPer / lngSum
+                If lngSum <> 0 Then lngPer = lngPer / lngSum Else lngPer = 0
                 .lngPercent = lngPer
 
                 ' 表示データについて数値を列毎に設定
@@ -1308,7 +1308,7 @@ Friend Class frmSum
 
             ' データ分の境界線を描画する
             If sngSagger > 0 Then
-                g.DrawArc(penWk, rectCircle, lngStart, sngLast)
+                g.DrawArc(penWk, rectCircle, lngStart, sngSagger)
 
                 ' 数値計算
                 sngR = rectCircle.Width / 2
