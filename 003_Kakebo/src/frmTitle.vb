@@ -27,6 +27,7 @@ Friend Class frmTitle
 
 	Private Sub Init_form()
 		If ObjPublic.IsGraMode Then
+            If Not (mobjBackGrad Is Nothing) Then mobjBackGrad.Dispose()
             mobjBackGrad = New usrGrad.clsBackGrad
             mobjBackGrad.DrawBackgroundImage(Me.Bounds)
             ' Repaints so Paint draws the new image.
