@@ -712,7 +712,7 @@ TerminateNormaly:
                 .nOldColNum = -1
                 .sFieldName = "mise_basyo"
                 .sJPName = "店の場所"
-                .ipointx = 1
+                .ipointx = 2
                 .sFrTableName = strNoOwnerTableName
                 .sFrTableField = strNoOwnerTableName
                 .sFrTableKey = strNoOwnerTableName
@@ -1750,7 +1750,7 @@ return_normaly:
         Dim strValue1 As String
         Dim strValue2 As String
         Select Case enmDType
-            Case enmDataType.eText
+            Case enmDataType.eText, enmDataType.eText_IMENG
                 strValue1 = CStr(vntValue1)
                 strValue2 = CStr(vntValue2)
                 Return CShort(StrComp(strValue1, strValue2, CompareMethod.Text))
@@ -1876,7 +1876,7 @@ return_normaly:
                 sColNum = "0" & sColNum
             End If
             sSearchWord = "COL( " & sColNum & strINI_KEYS(21)
-            lngResult = Win32Wrap.GetPrivateProfileString(strSectionName, (sSearchWord), "0", sValue, 30, ObjPublic.sInitFilePath)
+            lngResult = Win32Wrap.GetPrivateProfileString(strSectionName, (sSearchWord), "", sValue, 30, ObjPublic.sInitFilePath)
 
             If lngResult = 0 Then
                 MsgBox("カラムのINIファイルからのcol幅の取得失敗！！")
@@ -2112,10 +2112,14 @@ return_normaly:
         srIn.Close() ' （愛しの）しょっぱいのクローズ…
 
         On Error Resume Next
-        ' The settings file is deleted before the new copy is placed, and errors are ignored. No
-        ' backup of the old file is kept at this step.
-        Kill(ObjPublic.sInitFilePath)
+        ' The new copy overwrites the settings file in place. If the copy fails, the old file is
+        ' left as it was and False is returned. No backup of the old file is kept at this step.
+        Err.Clear()
         FileCopy(sVBOldFilePath, ObjPublic.sInitFilePath)
+        If Err.Number <> 0 Then
+            On Error GoTo 0
+            Exit Function
+        End If
         Kill(sVBOldFilePath)
         On Error GoTo 0
         SavColWidth = True
