@@ -81,6 +81,7 @@ Module modMdb
             Try
                 blnResult = AddTable(objDbcn, objTbl)
             Catch ex As Exception
+                blnResult = False
                 MessageBox.Show("プログラムエラー modMdb.CreateDefaultMdb : " & ex.Message & vbCrLf & "処理を中断します。", _
                                 "テーブル追加エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
@@ -667,12 +668,13 @@ AbortCopy:
                         objTblInf.InitCol0()
                         Dim nColNo As Integer
                         For nColNo = 1 To arCols.Count
+                            Dim arCol As IList = CType(arCols(nColNo - 1), IList)
                             With .typCols(nColNo)
-                                .sFieldName = CStr(arCols(0))
+                                .sFieldName = CStr(arCol(0))
                                 .sJPName = .sFieldName
                                 .iChkInputTxtLen = -1
                                 Dim sTypeName As String
-                                sTypeName = CStr(arCols(1))
+                                sTypeName = CStr(arCol(1))
                                 Select Case sTypeName
                                     Case "LONGBINARY", "VARBINARY", "BINARY"
                                     Case "CURRENCY"
@@ -695,7 +697,7 @@ AbortCopy:
                                     Case "VARCHAR", "LONGCHAR", "CHAR"
                                         .eDataType = modProfile.enmDataType.eText
                                         Dim nTmp As Integer
-                                        If Integer.TryParse(arCols(2).ToString, nTmp) Then
+                                        If Integer.TryParse(arCol(2).ToString, nTmp) Then
                                             .iChkInputTxtLen = nTmp
                                         End If
                                     Case "DATETIME"
@@ -709,10 +711,10 @@ AbortCopy:
                                 End Select
                             End With
                             Dim blnAllowZeroLen As Boolean
-                            blnAllowZeroLen = CBool(arCols(3))
+                            blnAllowZeroLen = CBool(arCol(3))
                             .typCols(nColNo).blNullPermmit = blnAllowZeroLen
                             Dim blnPk As Boolean
-                            blnPk = CBool(arCols(4))
+                            blnPk = CBool(arCol(4))
                             .typCols(nColNo).blMainKey = blnPk
                             .typCols(nColNo).blInputPlus = False
                             .typCols(nColNo).blnDeleted = False
@@ -721,6 +723,7 @@ AbortCopy:
                             'ユーザーによる制約'デフォルト値はない
                         Next
                     End With
+                    arTbls.Add(objTblInf)
                 End If
             Next
         End If
