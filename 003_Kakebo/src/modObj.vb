@@ -186,6 +186,8 @@ Module modObj
                 ' For a string, Integer.MinValue is returned as the marker value, and no parsing
                 ' is attempted.
                 nItmp = Integer.MinValue
+            Case TypeCode.Int32, TypeCode.Int64
+                nItmp = CInt(objValue)
             Case TypeCode.Double
                 Dim dTmp As Double
                 dTmp = CDbl(objValue)
