@@ -96,14 +96,14 @@ Module modProfile
 
     Private Function ToAsciiStr(ByVal strUnicode As String) As String
 
-        Dim buffUnicode() As Byte = System.Text.Encoding.Unicode.GetBytes(strUnicode)
+        Dim buffUnicode() As Byte = System.Text.Encoding.ASCII.GetBytes(strUnicode)
         Dim buffAscii As String = System.Text.Encoding.ASCII.GetString(buffUnicode)
 
         Return buffAscii
     End Function
     Private Function ToUnicodeStr(ByVal strUnicode As String) As String
 
-        Dim buffAscii() As Byte = System.Text.Encoding.ASCII.GetBytes(strUnicode)
+        Dim buffAscii() As Byte = System.Text.Encoding.Unicode.GetBytes(strUnicode)
         Dim buffUnicode As String = System.Text.Encoding.Unicode.GetString(buffAscii)
 
         Return buffUnicode
