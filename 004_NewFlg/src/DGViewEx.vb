@@ -457,7 +457,7 @@ Public Class DGViewEx
                 Return True     'セル変更が行われるので全てを受け持つ(可能性あり) 
 
             Case Else
-                MyBase.ProcessDataGridViewKey(e)
+                Return MyBase.ProcessDataGridViewKey(e)
 
         End Select
 
@@ -934,8 +934,6 @@ Public Class DGViewEx
 
             'カレントセル更新
             Me.CurrentCell = Me.Item(e.ColumnIndex, e.RowIndex)
-
-            MyBase.OnCellMouseDown(e)
 
             objAbs = Nothing
 
@@ -1804,8 +1802,8 @@ Public Class DGViewEx
                 .Parent = Me.Parent
             End If
             .Width = 20
-            .Left = Me.Width
-            .Top = 0
+            .Left = Me.Left + Me.Width
+            .Top = Me.Top
             .Height = Me.Height
         End With
 
@@ -1917,13 +1915,13 @@ Public Class DGViewEx
             Next
 
             'ポジションがなく、空き地もない場合
+            ClearGridColor(mVirRowInf.objCellClr(0))
             For j = 0 To mVirRowInf.objCellClr.Length - 2
                 mVirRowInf.objCellClr(j).SetColor(mVirRowInf.objCellClr(j + 1))
             Next
 
-            ClearGridColor(mVirRowInf.objCellClr(0))
             SetGridColor(objNewClr)
-            mVirRowInf.objCellClr(0).SetColor(objNewClr)
+            mVirRowInf.objCellClr(mVirRowInf.objCellClr.Length - 1).SetColor(objNewClr)
         End With
     End Sub
 
@@ -2435,6 +2433,7 @@ Public Class DGViewEx
 
         brs = New SolidBrush(clr)
         graphics.FillRectangle(brs, rectDispArea)
+        brs.Dispose()
 
 
     End Sub
