@@ -478,11 +478,13 @@ Public Class usrFlg
             Dim sbClip As New System.Text.StringBuilder("")
             For nRow As Integer = objCelR.X0.Y To objCelR.X1.Y 'Row:Start to end
                 Dim sbRowClip As New System.Text.StringBuilder("")
+                Dim blnFirstCol As Boolean = True
                 For nCol As Integer = objCelR.X0.X To objCelR.X1.X    'Col:Start to end
                     If .Columns(nCol).Visible = True Then
-                        If objCelR.X0.X <> nCol Then
+                        If blnFirstCol = False Then
                             sbRowClip.Append(vbTab)
                         End If
+                        blnFirstCol = False
                         Dim objData As Object = FieldObj(nRow, nCol)
                         If objData Is Nothing = False Then
                             sbRowClip.Append(objData.ToString())
@@ -780,7 +782,7 @@ Public Class usrFlg
                 If IsNumeric(objOldData) = False Then
                     isDifferent = True
                 Else
-                    lngOldVal = CInt(objOldData)
+                    lngOldVal = CLng(objOldData)
                     If lngNewVal <> lngOldVal Then
                         isDifferent = True
                     End If
@@ -1061,7 +1063,7 @@ Public Class usrFlg
     End Sub
 
     Private Sub Finalize_UndoInf()
-        marUndoInfs = New ArrayList
+        If marUndoInfs Is Nothing Then marUndoInfs = New ArrayList
 
         Do While marUndoInfs.Count > 0
             Dim objUndoInf As clsUndInf
@@ -2087,7 +2089,7 @@ Public Class usrFlg
                 nRowCntMax = MaxRow
                 For nRowCnt = 0 To nRowCntMax - 1
                     aData = CType(marCellDatas.Item(nRowCnt), ArrayList)
-                    For nColCnt = value To MaxCol - 1
+                    For nColCnt = nColCntMax - 1 To value Step -1
                         aData.RemoveAt(nColCnt)
                     Next
                 Next
@@ -2632,8 +2634,8 @@ nothingToDo:
         mblnInit_InputColsNum_OK = False
         mblnCellChanged = False
         ReDim menmColInputType(dgvMain.ColumnCount - 1)
-        For Each objColInptuType As enmCOL_TYPE In menmColInputType
-            objColInptuType = enmCOL_TYPE.NONE
+        For nColInputIdx As Integer = 0 To menmColInputType.Length - 1
+            menmColInputType(nColInputIdx) = enmCOL_TYPE.NONE
         Next
         mCtrlKeyDown = False
         mblnAutoRefresh = True
@@ -3267,7 +3269,7 @@ nothingToDo:
         If Not (mdlgt_IsDataLoadedCallBack Is Nothing) Then
             Dim blnIsLoaded As Boolean
 
-            blnIsLoaded = mdlgt_IsDataLoadedCallBack.Invoke(e.RowIndex)
+            blnIsLoaded = mdlgt_IsDataLoadedCallBack.Invoke(dgvMain.GetAbsRowNum(e.RowIndex))
             If blnIsLoaded = False Then
                 e.Value = "(NoLoaded)"
                 Exit Sub
