@@ -1505,7 +1505,7 @@ EventExitSub:
 
         Select Case menmSrtDataType
 
-            Case modProfile.enmDataType.eText
+            Case modProfile.enmDataType.eText, modProfile.enmDataType.eText_IMENG
                 strDiffA = objDiffA.ToString()
 
                 strDiffB = objDiffB.ToString()
