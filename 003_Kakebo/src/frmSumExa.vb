@@ -524,8 +524,8 @@ Friend Class frmSumExa
 	''' Rewrites this table's section of the INI file. First every line starting with "SumTNum( xx
 	''' )" is dropped by copying the file through "_tmp". Then each preset is written again,
 	''' numbered from 00. Dropping first keeps entries past the new count, or past a shorter inner
-	''' list, from being read back later. Returns -1 if the files cannot be opened, 0 once all
-	''' presets are written.
+	''' list, from being read back later. Returns -1 if the files cannot be opened or the copy
+	''' cannot be put back, 0 once all presets are written.
 	''' </summary>
 	Private Function SaveList() As Short
 		Dim intNum, intItem As Short
@@ -570,8 +570,10 @@ Friend Class frmSumExa
 		srIni.Close()
 		
 		On Error Resume Next
-		Kill(ObjPublic.sInitFilePath)
+		' The copy overwrites the settings file in place, so a failed copy leaves it as it was.
+		Err.Clear()
 		FileCopy(strTmpFileName, ObjPublic.sInitFilePath)
+		If Err.Number <> 0 Then GoTo SaveList_ERR_Renamed
 		Kill(strTmpFileName)
 		On Error GoTo 0
 		
