@@ -19,6 +19,9 @@ Public Class FirstStartTests
             Dim objRs = TestData.OpenRecords(objDb, clsPublic.clsTableInf.GetTblInf(arTbls, nTbl).strName)
             Assert.Equal(0, objRs.RowCount)
             objRs.CloseRecordSet()
+            ' Each column has a grid column of its own, 0 to n-1.
+            Dim typCols() As modKakei.typRecordDataType = clsPublic.clsTableInf.GetTblInf(arTbls, nTbl).typCols
+            Assert.Equal(Enumerable.Range(0, typCols.Length - 1), typCols.Skip(1).Select(Function(c) c.ipointx).OrderBy(Function(n) n))
         Next
         objDb.DisConnect()
     End Sub

@@ -88,6 +88,19 @@ Public Class InputTests
         Dim sqlWin As Form = objPub.GetForms().OfType(Of frmSQLExcec)().FirstOrDefault()
         Assert.NotNull(sqlWin)
         sqlWin.Dispose()
+
+        ' 集計 numbers a table's summary windows with the smallest number no open one has.
+        frm.cmbTbl.SelectedIndex = 0
+        For i As Integer = 1 To 3
+            CallPrivate(frm, "cmdSum_Click", frm, EventArgs.Empty)
+        Next
+        objPub.GetForms().OfType(Of frmSum)().Single(Function(f) f.mSameTblNum = 2).Close()
+        CallPrivate(frm, "cmdSum_Click", frm, EventArgs.Empty)
+        CallPrivate(frm, "cmdSum_Click", frm, EventArgs.Empty)
+        Assert.Equal({1, 2, 3, 4}, objPub.GetForms().OfType(Of frmSum)().Select(Function(f) CInt(f.mSameTblNum)).OrderBy(Function(n) n))
+        For Each frmOpen As frmSum In objPub.GetForms().OfType(Of frmSum)().ToArray()
+            frmOpen.Close()
+        Next
         frm.Dispose()
     End Sub
 

@@ -160,6 +160,11 @@ Public Class SumTests
         frm.CmdRangeCng.PerformClick()
         Assert.Equal("年 = 2026 AND 購入金額 >= 300 AND 分類 = '日用品'", frmRng.RchCond.Text)
         Assert.Equal(New String() {"500:日用品"}, Rows(frm))
+
+        ' A condition broken over lines with Enter, and ending in a line break.
+        frmRng.SetJpSql("年 = 2026" & vbLf & "AND 購入金額 >= 300  " & vbCrLf)
+        Assert.Equal("", frmRng.tslStatus.Text)
+        Assert.Equal(New String() {"300:食費", "500:日用品"}, Rows(frm))
     End Sub
 
     <Fact>
@@ -193,6 +198,16 @@ Public Class SumTests
         Assert.True(frm.picGraph.Width > nWidth)
         frm.cmdZoomOut.PerformClick()
         Assert.InRange(frm.picGraph.Width, nWidth - 1, nWidth + 1)
+
+        ' Purchases of 0 yen come to a total of nothing, and the chart has no slice to draw.
+        TestData.AddRow(modKakei.ObjDBAccess, "buy_tbl", "buy_no", 5, "buy_year", "2026", "buy_month", 3, "buy_day", 1,
+                        "buy_bunruino", 1, "buy_naiyouno", 1, "buy_kinaaku", 0, "buy_shiyousyano", 1)
+        frm.cmdViewCng.PerformClick()
+        frm.CmdRangeCng.PerformClick()
+        Opened(Of frmRngSel)().SetJpSql("購入金額 = 0")
+        Assert.Equal(New String() {"0:食費"}, Rows(frm))
+        frm.cmdViewCng.PerformClick()
+        Assert.True(frm.pnlGraph.Visible)
     End Sub
 
     <Fact>

@@ -310,6 +310,23 @@ Public Class TableEditorTests
         Assert.False(modKakei.IsHaveFrKey(objNaiyou))
     End Sub
 
+    ''' <summary>Names are cleared on the way to new ones: two cleared names are no duplicates.</summary>
+    <Fact>
+    Public Sub NamesOfTwoColumnsCanBothBeCleared()
+        OpenTables()
+        Dim frm As frmDBETbl = OpenEditor(1)
+        AddColumn(frm, "支払方法", "buy_payment", 2, 20)
+        AddColumn(frm, "支払日", "buy_payday", 4, 0)
+        For nColNo As Integer = 13 To 14
+            SelectColumn(frm, nColNo)
+            frm.tstxtColNameJP.Text = ""
+            frm.tstxtColName.Text = ""
+        Next
+        Dim typCols() As modKakei.typRecordDataType = Table(1).typCols
+        Assert.Equal({"", "", "", ""}, {typCols(13).sJPName, typCols(13).sFieldName, typCols(14).sJPName, typCols(14).sFieldName})
+        Assert.DoesNotContain("重複", frm.tslMsg.Text)
+    End Sub
+
     <Fact>
     Public Sub ClosingAsksToSaveAndAFailedSavePutsBothFilesBack()
         Dim abIni() As Byte = IO.File.ReadAllBytes(mobjPub.sInitFilePath)
