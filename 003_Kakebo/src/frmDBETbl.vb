@@ -657,36 +657,24 @@ Public Class frmDBETbl
         mobjTbl.strName = tstxtTableName.Text
 
         mfrmParent.SetChangedFlag()
-        'もし他テーブルがここを参照していた場合の処理 Fr
+        'もし他テーブル（自テーブルを含む）がここを参照していた場合の処理 Fr
         For nCheck = 1 To marTbls.Count - 1
-            If nCheck = mnTblNo Then
-            Else
-                objTmp = marTbls(nCheck)
-                If objTmp.blnDeleted Then Continue For      '廃棄アイテム
+            objTmp = marTbls(nCheck)
+            If objTmp.blnDeleted Then Continue For      '廃棄アイテム
 
-                '保存項目毎にチェック
-                For nCol As Integer = 1 To objTmp.typCols.Length - 1
-                    With objTmp.typCols(nCol)
-                        If .blnDeleted Then Continue For    '廃棄アイテム
-                        If Not IsHaveFrKey(objTmp.typCols(nCol)) Then Continue For
+            '保存項目毎にチェック
+            For nCol As Integer = 1 To objTmp.typCols.Length - 1
+                With objTmp.typCols(nCol)
+                    If .blnDeleted Then Continue For    '廃棄アイテム
+                    If Not IsHaveFrKey(objTmp.typCols(nCol)) Then Continue For
 
-                        'テーブル名の比較
-                        If .sFrTableName = strNameBefore Then
-                            .sFrTableName = mobjTbl.strName
-                        End If
-                    End With
-                Next
+                    'テーブル名の比較
+                    If .sFrTableName = strNameBefore Then
+                        .sFrTableName = mobjTbl.strName
+                    End If
+                End With
+            Next
 
-            End If
-        Next
-
-        '自テーブル内の参照も更新する
-        For nCol As Integer = 1 To mobjTbl.typCols.Length - 1
-            With mobjTbl.typCols(nCol)
-                If .blnDeleted Then Continue For    '廃棄アイテム
-                If Not IsHaveFrKey(mobjTbl.typCols(nCol)) Then Continue For
-                If .sFrTableName = strNameBefore Then .sFrTableName = mobjTbl.strName
-            End With
         Next
 
     End Sub
