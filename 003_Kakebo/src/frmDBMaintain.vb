@@ -282,7 +282,8 @@ CSCloseFrm:
             MessageBox.Show("ファイル " & strImportSpecifiedMdbPath & _
                 "を" & _
                 ObjPublic.sDBPath & "にコピーできません。処理を中断します。")
-            Call TryKill(strCurrentBackupIniPath)
+            ' The imported ini is deleted so that the restore can copy the backup in its place.
+            Call TryKill(ObjPublic.sInitFilePath)
             GoTo IMPORTBACKUPRESTORE
         End If
         '正常終了↓

@@ -146,6 +146,18 @@ Public Class MaintenanceTests
         Assert.Equal("", Rows(mobjPub.sDBPath, "buy_tbl"))
         Assert.DoesNotContain(IniLines(), Function(l) l.StartsWith("DBBackup_LastDirDone"))
 
+        ' A backup whose mdb another program holds open is not taken, and the live pair stays as it was.
+        modProfile.Win32Wrap.WritePrivateProfileString("buy_tbl", "COL( 02 )CellWidth", "99", mobjPub.sInitFilePath)
+        Dim strIni() As String = IniLines()
+        Using fsOpen As New FileStream(Path.Combine(strDir, "backup.mdb"), FileMode.Open, FileAccess.Read, FileShare.None), _
+              ans As New Answers(Path.Combine(strDir, "backup.mdb"), DialogResult.OK)
+            Click(mfrmMaint, "cmdDbImport_Click")
+            Assert.EndsWith("にコピーできません。処理を中断します。", ans.Messages.Single())
+        End Using
+        Assert.Equal(strIni, IniLines())
+        Assert.Equal("", Rows(mobjPub.sDBPath, "buy_tbl"))
+        Assert.Equal({"Kakebo.ini", "Kakebo.mdb"}, DbFiles())
+
         Using ans As New Answers(Path.Combine(strDir, "backup.mdb"), DialogResult.OK)
             Click(mfrmMaint, "cmdDbImport_Click")
             Assert.Equal({"インポートが終了しました。"}, ans.Messages)
