@@ -504,7 +504,7 @@ FINRESET:
 
     Private Sub cmdSqlDInput_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSqlDInput.Click
         For Each frmCurrent As Form In ObjPublic.GetForms()
-            If frmCurrent Is frmSQLExcec Then
+            If TypeOf frmCurrent Is frmSQLExcec Then
                 GoTo FINSQLDINPUT
             End If
         Next frmCurrent

@@ -219,6 +219,8 @@ Public Class MaintenanceTests
 
     <Fact>
     Public Sub SqlWindowCreatesAFileAndRunsTheTypedStatementsSeenInTheDataEntryWindow()
+        ' A second click finds the open window and opens no other.
+        Click(mfrmMaint, "cmdSqlDInput_Click")
         Click(mfrmMaint, "cmdSqlDInput_Click")
         Dim frm As frmSQLExcec = mobjPub.GetForms().OfType(Of frmSQLExcec)().Single()
         Dim grid As NewFlg.usrFlg = CType(GetType(frmSQLExcec).GetProperty("usrFlg", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), NewFlg.usrFlg)
