@@ -313,7 +313,13 @@ MdbRebuildFailure:
             With objWkRs
                 'レコードセットのすべてのレコードを昇順にソートした状態で取得する
                 .SetSortCol(objTbl.typCols(nMainColNo).sFieldName)
-                .GetRecordSet(objTbl.strName)
+                ' A table the old file does not hold has no data to copy, and stays empty.
+                Try
+                    .GetRecordSet(objTbl.strName)
+                Catch ex As Exception
+                    ex = Nothing
+                    Continue For
+                End Try
                 'レコードポインタを移動させるので昇順にしておいた
                 .MoveFirst()
             End With
@@ -352,7 +358,13 @@ MdbRebuildFailure:
                 ' name, so the column order may differ between the two files.
                 For nColNo = 1 To objTbl.typCols.Length - 1
                     With objTbl
-                        obj = objWkRs(.typCols(nColNo).sFieldName)
+                        ' A column the old table does not hold stays empty.
+                        Try
+                            obj = objWkRs(.typCols(nColNo).sFieldName)
+                        Catch ex As Exception
+                            ex = Nothing
+                            Continue For
+                        End Try
                         objRs.Field(.typCols(nColNo).sFieldName) = obj
                     End With
                 Next

@@ -201,6 +201,20 @@ Public Class MaintenanceTests
             Assert.Equal(kv.Value, Rows(mobjPub.sDBPath, kv.Key))
         Next
         Assert.Equal({"Kakebo.ini", "Kakebo.mdb"}, DbFiles())
+
+        ' A table and a column the ini defines and the file lacks come back empty.
+        Dim objDb As New dbaccess.clsDBAccess()
+        Assert.True(objDb.Connect(mobjPub.sDBPath))
+        objDb.ExecQry("DROP TABLE mise_tbl")
+        objDb.ExecQry("ALTER TABLE buy_tbl DROP COLUMN buy_biko")
+        objDb.DisConnect()
+        Using ans As New Answers(DialogResult.Yes, DialogResult.OK)
+            Click(mfrmMaint, "cmdOptimize_Click")
+            Assert.Equal("最適化処理が終了しました。", ans.Messages(1))
+        End Using
+        For Each kv As KeyValuePair(Of String, String) In dicBefore
+            Assert.Equal(kv.Value, Rows(mobjPub.sDBPath, kv.Key))
+        Next
     End Sub
 
     <Fact>
