@@ -1561,16 +1561,16 @@ Partial Friend Class frmInput
                             Exit Function
                         End If
                     End If
-                    csn1 = .Field(CInt(eff), mCols(nTCols).ipointx)
+                    csn1 = .Field(CInt(eff), mFrCols(TmpCol1).ipointx)
                     sflg = True
-                    If IsEnmTypeNum(mFrCols(TmpCol1).eFrColDataType) Then
+                    If IsEnmTypeNum(mFrCols(TmpCol1).eFrColDataType) And csn1 <> "" Then
                         sflg = IsNumeric(csn1)
                     End If
                     If Not sflg Then
-                        .ColorSet(mCols(nTCols).ipointx, CInt(eff), System.Drawing.Color.Red)
+                        .ColorSet(mFrCols(TmpCol1).ipointx, CInt(eff), System.Drawing.Color.Red)
                         usrFlg.Redraw = True
                         .TopRow = CInt(eff)
-                        .TopCol = mCols(nTCols).ipointx
+                        .TopCol = mFrCols(TmpCol1).ipointx
                         .CellDeSelect()
                         InputCheck = CStr(3)
                         Exit Function

@@ -176,6 +176,19 @@ Public Class InputTests
         Assert.Equal("1", Check(frm))
         frm.Grid.IsCellsChanged = False
         frm.Close()
+
+        ' A numeric lookup column checks the value typed, not its key, which a new value has yet to get.
+        modProfile.Win32Wrap.WritePrivateProfileString("buy_tbl", "COL( 05 )GaibuTableColeDataType", "eInteger", objPub.sInitFilePath)
+        frm = New AddForm()
+        frm.Open(1)
+        Fill(frm, 0, "2026", "12", "1", "12", "パン", "320", "太郎")
+        Assert.Equal("0", Check(frm))
+        Fill(frm, 0, "2026", "12", "1", "", "パン", "320", "太郎")
+        Assert.Equal("0", Check(frm))
+        Fill(frm, 0, "2026", "12", "1", "食費", "パン", "320", "太郎")
+        Assert.Equal("3", Check(frm))
+        frm.Grid.IsCellsChanged = False
+        frm.Close()
     End Sub
 
     <Fact>
