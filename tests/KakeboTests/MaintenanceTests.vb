@@ -146,6 +146,18 @@ Public Class MaintenanceTests
         Assert.Equal("", Rows(mobjPub.sDBPath, "buy_tbl"))
         Assert.DoesNotContain(IniLines(), Function(l) l.StartsWith("DBBackup_LastDirDone"))
 
+        ' A backup whose mdb another program holds open is not taken, and the live pair stays as it was.
+        modProfile.Win32Wrap.WritePrivateProfileString("buy_tbl", "COL( 02 )CellWidth", "99", mobjPub.sInitFilePath)
+        Dim strIni() As String = IniLines()
+        Using fsOpen As New FileStream(Path.Combine(strDir, "backup.mdb"), FileMode.Open, FileAccess.Read, FileShare.None), _
+              ans As New Answers(Path.Combine(strDir, "backup.mdb"), DialogResult.OK)
+            Click(mfrmMaint, "cmdDbImport_Click")
+            Assert.EndsWith("にコピーできません。処理を中断します。", ans.Messages.Single())
+        End Using
+        Assert.Equal(strIni, IniLines())
+        Assert.Equal("", Rows(mobjPub.sDBPath, "buy_tbl"))
+        Assert.Equal({"Kakebo.ini", "Kakebo.mdb"}, DbFiles())
+
         Using ans As New Answers(Path.Combine(strDir, "backup.mdb"), DialogResult.OK)
             Click(mfrmMaint, "cmdDbImport_Click")
             Assert.Equal({"インポートが終了しました。"}, ans.Messages)
@@ -189,6 +201,20 @@ Public Class MaintenanceTests
             Assert.Equal(kv.Value, Rows(mobjPub.sDBPath, kv.Key))
         Next
         Assert.Equal({"Kakebo.ini", "Kakebo.mdb"}, DbFiles())
+
+        ' A table and a column the ini defines and the file lacks come back empty.
+        Dim objDb As New dbaccess.clsDBAccess()
+        Assert.True(objDb.Connect(mobjPub.sDBPath))
+        objDb.ExecQry("DROP TABLE mise_tbl")
+        objDb.ExecQry("ALTER TABLE buy_tbl DROP COLUMN buy_biko")
+        objDb.DisConnect()
+        Using ans As New Answers(DialogResult.Yes, DialogResult.OK)
+            Click(mfrmMaint, "cmdOptimize_Click")
+            Assert.Equal("最適化処理が終了しました。", ans.Messages(1))
+        End Using
+        For Each kv As KeyValuePair(Of String, String) In dicBefore
+            Assert.Equal(kv.Value, Rows(mobjPub.sDBPath, kv.Key))
+        Next
     End Sub
 
     <Fact>
@@ -207,6 +233,8 @@ Public Class MaintenanceTests
 
     <Fact>
     Public Sub SqlWindowCreatesAFileAndRunsTheTypedStatementsSeenInTheDataEntryWindow()
+        ' A second click finds the open window and opens no other.
+        Click(mfrmMaint, "cmdSqlDInput_Click")
         Click(mfrmMaint, "cmdSqlDInput_Click")
         Dim frm As frmSQLExcec = mobjPub.GetForms().OfType(Of frmSQLExcec)().Single()
         Dim grid As NewFlg.usrFlg = CType(GetType(frmSQLExcec).GetProperty("usrFlg", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), NewFlg.usrFlg)
