@@ -193,27 +193,22 @@ Public Class MaintenanceTests
         Next
         Assert.Equal("", dicBefore("mise_tbl"))
 
-        Using ans As New Answers(DialogResult.Yes, DialogResult.OK)
-            Click(mfrmMaint, "cmdOptimize_Click")
-            Assert.Equal("最適化処理が終了しました。", ans.Messages(1))
-        End Using
-        For Each kv As KeyValuePair(Of String, String) In dicBefore
-            Assert.Equal(kv.Value, Rows(mobjPub.sDBPath, kv.Key))
-        Next
-        Assert.Equal({"Kakebo.ini", "Kakebo.mdb"}, DbFiles())
-
-        ' A table and a column the ini defines and the file lacks come back empty.
-        Dim objDb As New dbaccess.clsDBAccess()
-        Assert.True(objDb.Connect(mobjPub.sDBPath))
-        objDb.ExecQry("DROP TABLE mise_tbl")
-        objDb.ExecQry("ALTER TABLE buy_tbl DROP COLUMN buy_biko")
-        objDb.DisConnect()
-        Using ans As New Answers(DialogResult.Yes, DialogResult.OK)
-            Click(mfrmMaint, "cmdOptimize_Click")
-            Assert.Equal("最適化処理が終了しました。", ans.Messages(1))
-        End Using
-        For Each kv As KeyValuePair(Of String, String) In dicBefore
-            Assert.Equal(kv.Value, Rows(mobjPub.sDBPath, kv.Key))
+        ' The second time the file lacks a table and a column that the ini defines, and they come back empty.
+        For Each arDrops As String() In {New String() {}, New String() {"DROP TABLE mise_tbl", "ALTER TABLE buy_tbl DROP COLUMN buy_biko"}}
+            Dim objDb As New dbaccess.clsDBAccess()
+            Assert.True(objDb.Connect(mobjPub.sDBPath))
+            For Each strSql As String In arDrops
+                objDb.ExecQry(strSql)
+            Next
+            objDb.DisConnect()
+            Using ans As New Answers(DialogResult.Yes, DialogResult.OK)
+                Click(mfrmMaint, "cmdOptimize_Click")
+                Assert.Equal("最適化処理が終了しました。", ans.Messages(1))
+            End Using
+            For Each kv As KeyValuePair(Of String, String) In dicBefore
+                Assert.Equal(kv.Value, Rows(mobjPub.sDBPath, kv.Key))
+            Next
+            Assert.Equal({"Kakebo.ini", "Kakebo.mdb"}, DbFiles())
         Next
     End Sub
 
